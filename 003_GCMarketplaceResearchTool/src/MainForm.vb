@@ -1,0 +1,310 @@
+Imports System.IO
+Imports Proxy.ProductRequestService
+Imports DRABELIO.Framework
+Imports System.ComponentModel
+Imports System.Drawing
+Imports System.Linq
+Imports System.Xml.Linq
+Imports Telerik.WinControls
+
+Partial Public Class MainForm
+    Inherits Telerik.WinControls.UI.RadRibbonForm
+
+#Region " Events "
+
+    Private Sub bgPrice_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+
+        Dim objListPriceDetails As New List(Of MasterItems)
+        objListPriceDetails = GetPriceDetails(DirectCast(e.Argument, List(Of MasterItems)))
+        listPriceDetails.AddRange(objListPriceDetails)
+        Application.DoEvents()
+    End Sub
+
+    Private Sub bgProduct_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Dim objListProducts As New List(Of Product)
+        objListProducts = GetBaseProductDetails(DirectCast(e.Argument, List(Of MasterItems)))
+        listProductDetails.AddRange(objListProducts)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' This method is used to close the application on menu exit click.
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub rdbtnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        End
+    End Sub
+
+    'sample file
+
+    Private Sub rbtnSampleFile_Click(ByVal sender As Object, ByVal e As EventArgs)
+
+        On Error Resume Next
+
+        Process.Start(Application.StartupPath + "//asinsample.txt")
+    End Sub
+
+    ''' <summary>
+    ''' Handles the event when selected seller ranking is lost focus
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub SellerRanking_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        On Error Resume Next
+
+        If (rtxtStarRating.Value <> "0" And rtxtStarRating.Value <> "") Or (rtxtTotalRating.Text <> "0" And rtxtTotalRating.Value <> "") Then
+            SaveConfiguration()
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Handles the event when filter is checked or unchecked
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub chkStarRating_IsCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        SaveConfiguration()
+
+    End Sub
+
+    ''' <summary>
+    ''' This method is used to start the process of creating amazon key
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub rbtnCreateAmazonKey_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        Process.Start("http://www.researchtools.example/how-to-create-amazon-key")
+
+    End Sub
+
+    ''' <summary>
+    ''' Listens to the radio checbox changed event and shows the respective columns based on the selection
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="args"></param>
+    ''' <remarks></remarks>
+    Private Sub CheckedChanged(ByVal sender As System.Object, ByVal args As Telerik.WinControls.UI.StateChangedEventArgs)
+
+
+        ShowColumnsBasedOnCountry()
+    End Sub
+
+
+    ''' <summary>
+    ''' This method is used to show and hide Shipping Weight column with respect to the ShippingWeight checkbox value change.
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub chkShippingWeight_IsCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        If chkShippingWeight.Checked = True Then
+            itemsGrid.Columns(GRID_COLUMN_SHIPPINGWEIGHT).IsVisible = True
+        Else
+            itemsGrid.Columns(GRID_COLUMN_SHIPPINGWEIGHT).IsVisible = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' This method is used to download file when clicked download link
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub llblDownload_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+        Dim strPath As String = Path.GetTempPath + "Installer.msi"
+        Try
+            My.Computer.Network.DownloadFile(llblDownload.Tag, strPath, "", "", True, 10000, True)
+
+        Catch ex As Exception
+            Return
+        End Try
+        Process.Start(strPath)
+    End Sub
+
+
+    ''' <summary>
+    ''' Handles the events when row is selected in the grid view
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub itemsGrid_CellClick(ByVal sender As System.Object, ByVal e As Telerik.WinControls.UI.GridViewCellEventArgs)
+
+        On Error Resume Next
+        If e.RowIndex < -1 Then
+            Exit Sub
+        End If
+
+        Select Case e.Column.Name
+            Case GRID_COLUMN_TECHDETAILLINK, GRID_COLUMN_BABYREGISTRYLINK, GRID_COLUMN_WEDDINGREGISTRYLINK, GRID_COLUMN_WISHLISTLINK, GRID_COLUMN_TELLAFRIENDLINK, GRID_COLUMN_REVIEWPAGELINK, GRID_COLUMN_AMAZON_US_HOME_PAGE, GRID_COLUMN_AMAZON_US_LARGE_IMAGE, GRID_COLUMN_AMAZON_UK_HOME_PAGE, GRID_COLUMN_AMAZON_UK_LARGE_IMAGE, GRID_COLUMN_AMAZON_FR_HOME_PAGE, GRID_COLUMN_AMAZON_FR_LARGE_IMAGE, GRID_COLUMN_AMAZON_DE_HOME_PAGE, GRID_COLUMN_AMAZON_DE_LARGE_IMAGE, GRID_COLUMN_AMAZON_JP_HOME_PAGE, GRID_COLUMN_AMAZON_JP_LARGE_IMAGE, GRID_COLUMN_AMAZON_CA_HOME_PAGE, GRID_COLUMN_AMAZON_CA_LARGE_IMAGE
+                Process.Start(e.Row.Cells(e.Column.Name).Value.ToString, True)
+
+            Case GRID_COLUMN_AMAZON_US_REFRESH, GRID_COLUMN_AMAZON_UK_REFRESH, GRID_COLUMN_AMAZON_FR_REFRESH, GRID_COLUMN_AMAZON_DE_REFRESH, GRID_COLUMN_AMAZON_JP_REFRESH, GRID_COLUMN_AMAZON_CA_REFRESH
+
+                lblPleaseWait.Text = " Please wait while downloading data ..."
+
+                'Added code for the refresh price
+
+                Dim objMasterItems As New List(Of MasterItems)
+                Dim priceDetails As New List(Of MasterItems)
+                Dim singleItem As New MasterItems
+                Dim _RefreshgridItem As XElement
+
+                singleItem.Type = listMasterItems(itemsGrid.CurrentRow.Index).Type
+                singleItem.Code = listMasterItems(itemsGrid.CurrentRow.Index).Code
+
+                objMasterItems.Add(singleItem)
+                priceDetails = GetPriceDetails(objMasterItems)
+
+
+                _RefreshgridItem = New XElement("RootGridItem", From a In listMasterItems _
+                                                 Join b In listProductDetails On a.Code Equals b.ASIN _
+                                                 Join c In priceDetails On a.Code Equals c.Code _
+                                                 Select <GridItem>
+                                                            <%= From al In a %>
+                                                            <%= From bl In b %>
+                                                            <%= From cl In c %>
+                                                        </GridItem>)
+
+                lblPleaseWait.Text = "Process completed successfully"
+
+        End Select
+
+    End Sub
+
+    ''' <summary>
+    ''' This method is used to format the grid cells
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub itemsGrid_CellFormatting(ByVal sender As Object, ByVal e As Telerik.WinControls.UI.CellFormattingEventArgs)
+
+        On Error Resume Next
+
+        Select Case e.Column.Name
+            Case GRID_COLUMN_TECHDETAILLINK
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_TECHNICALDETAILS_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Technical Details Link"
+            Case GRID_COLUMN_BABYREGISTRYLINK
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_BABY_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Baby Registry Link"
+            Case GRID_COLUMN_WEDDINGREGISTRYLINK
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_WEDDING_REGISTRY_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Wedding Registry Link"
+            Case GRID_COLUMN_WISHLISTLINK
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_WISHLIST_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Wish list Link"
+            Case GRID_COLUMN_TELLAFRIENDLINK
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_TELL_A_FRIEND_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Tell a Friend Link"
+            Case GRID_COLUMN_REVIEWPAGELINK
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_REVIEW_PAGE_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Review Page Link"
+            Case GRID_COLUMN_AMAZON_US_HOME_PAGE, GRID_COLUMN_AMAZON_UK_HOME_PAGE, GRID_COLUMN_AMAZON_FR_HOME_PAGE, GRID_COLUMN_AMAZON_DE_HOME_PAGE, GRID_COLUMN_AMAZON_JP_HOME_PAGE, GRID_COLUMN_AMAZON_CA_HOME_PAGE
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_HOME_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Open Details Page"
+
+            Case GRID_COLUMN_AMAZON_US_LARGE_IMAGE, GRID_COLUMN_AMAZON_UK_LARGE_IMAGE, GRID_COLUMN_AMAZON_FR_LARGE_IMAGE, GRID_COLUMN_AMAZON_DE_LARGE_IMAGE, GRID_COLUMN_AMAZON_JP_LARGE_IMAGE, GRID_COLUMN_AMAZON_CA_LARGE_IMAGE
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_LARGE_IMAGE_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Open Large Image Page"
+
+            Case GRID_COLUMN_AMAZON_US_REFRESH, GRID_COLUMN_AMAZON_UK_REFRESH, GRID_COLUMN_AMAZON_FR_REFRESH, GRID_COLUMN_AMAZON_DE_REFRESH, GRID_COLUMN_AMAZON_JP_REFRESH, GRID_COLUMN_AMAZON_CA_REFRESH
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_REFRESH_18x18)
+                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Refresh"
+        End Select
+
+        If Not TypeOf e.CellElement Is Telerik.WinControls.UI.GridDataCellElement Then
+            Return
+        End If
+
+        CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).DrawFill = True
+
+        CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).GradientStyle = GradientStyles.Solid
+
+        Select Case True
+
+            Case e.CellElement.ColumnInfo.Name.Contains("US")
+                If e.RowIndex Mod 2 = 1 Then
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(US_ALTERNATE_COLOR)
+                Else
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                End If
+            Case e.CellElement.ColumnInfo.Name.Contains("UK")
+                If e.RowIndex Mod 2 = 1 Then
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(UK_ALTERNATE_COLOR)
+                Else
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                End If
+            Case e.CellElement.ColumnInfo.Name.Contains("FR")
+                If e.RowIndex Mod 2 = 1 Then
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(FR_ALTERNATE_COLOR)
+                Else
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                End If
+            Case e.CellElement.ColumnInfo.Name.Contains("JP")
+                If e.RowIndex Mod 2 = 1 Then
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(JP_ALTERNATE_COLOR)
+                Else
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                End If
+            Case e.CellElement.ColumnInfo.Name.Contains("DE")
+                If e.RowIndex Mod 2 = 1 Then
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(DE_ALTERNATE_COLOR)
+                Else
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                End If
+            Case e.CellElement.ColumnInfo.Name.Contains("CA")
+                If e.RowIndex Mod 2 = 1 Then
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(CA_ALTERNATE_COLOR)
+                Else
+                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                End If
+            Case Else
+                CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+        End Select
+
+    End Sub
+
+    ''' <summary>
+    ''' Handles the event when row is added (or) removed from the grid View
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub itemsGrid_RowsChanged(ByVal sender As Object, ByVal e As Telerik.WinControls.UI.GridViewCollectionChangedEventArgs)
+
+        On Error Resume Next
+
+        lblPleaseWait.Text = "Total items selected - " & itemsGrid.Rows.ToList.Where(Function(r) CBool(r.Cells(GRID_COLUMN_SELECT).Value) = True).Count
+
+    End Sub
+
+    ''' <summary>
+    ''' Listens to the cell value change event
+    ''' </summary>
+    ''' <param name="sender"></param>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Private Sub itemsGrid_CellValueChanging(ByVal sender As System.Object, ByVal e As Telerik.WinControls.UI.ValueChangingEventArgs)
+        On Error Resume Next
+        If CType(itemsGrid.CurrentCell, Telerik.WinControls.UI.GridCellElement).ColumnInfo.Name = GRID_COLUMN_SELECT Then
+            itemsGrid.CurrentCell.Value = Not itemsGrid.CurrentCell.Value
+        End If
+
+    End Sub
+
+#End Region
+
+End Class
