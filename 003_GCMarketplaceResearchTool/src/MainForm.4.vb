@@ -24,9 +24,9 @@ Partial Public Class MainForm
     Private Sub ImportTextFile(ByVal TextFilePath As String)
         On Error Resume Next
         Dim objStreamReader As New StreamReader(TextFilePath)
-        ' UPC wins over ISBN, and Generic is used when neither is on; every line in the file gets
-        ' this one type.
-        Dim itemType As String = CStr(IIf(radrbUPC.ToggleState <> Enumerations.ToggleState.Off, Utilities.ITEM_CODES.UPC.ToString, IIf(radrbISBN.ToggleState <> Enumerations.ToggleState.Off, Utilities.ITEM_CODES.ISBN.ToString, Utilities.ITEM_CODES.Generic.ToString)))
+        ' UPC wins over ISBN, and ASIN (generic) is used when neither is on; every line in the
+        ' file gets this one type.
+        Dim itemType As String = CStr(IIf(radrbUPC.ToggleState <> Enumerations.ToggleState.Off, Utilities.ITEM_CODES.UPC.ToString, IIf(radrbISBN.ToggleState <> Enumerations.ToggleState.Off, Utilities.ITEM_CODES.ISBN.ToString, Utilities.ITEM_CODES.ASIN.ToString)))
         ' The list is kept between imports, so a new file appends to it.
         If (listMasterItems Is Nothing) Then
             listMasterItems = New List(Of DRABELIO.Framework.MasterItems)
@@ -99,11 +99,11 @@ Partial Public Class MainForm
         Try
             'If no item is in Price details then return all product items
             If PriceDetails.Count = 0 Then Return MasterPrductitems
-            ' An item is kept only when no entry in listProductDetails has a GLIdentifier equal to
-            ' its Code.
+            ' An item is kept only when no entry in listProductDetails has a Code equal to its
+            ' Code.
             objList =
                             (From pd In MasterPrductitems _
-                             Group Join priceDet In listProductDetails On pd.Code Equals priceDet.Code.GLIdentifier.Value Into details = Group _
+                             Group Join priceDet In listProductDetails On pd.Code Equals priceDet.Code Into details = Group _
                              Where details.Count = 0 Select pd).ToList
 
         Catch ex As Exception
@@ -127,18 +127,21 @@ Partial Public Class MainForm
             listPriceDetails.AddRange(FindMissedRows(listMasterItems, listPriceDetails))
             Windows.Forms.Application.DoEvents()
 
-            ' These are inner joins, so an item shows only if it matches product details by
-            ' GLIdentifier and price details by GTIN; SlNo and UPC come from the price entry.
+            ' These are inner joins, so an item is filled (through BindProductPrice, while the
+            ' element is built) only if it matches product details and price details by Code;
+            ' SlNo and UPC come from the price entry.
             Dim dataGridItems As New XElement("RootGridItem",
                                       From pd In listMasterItems
-                                      Join pds In listProductDetails On pd.Code Equals pds.Code.GLIdentifier.Value
-                                      Join pp In listPriceDetails On pds.GTIN Equals pp.Code
+                                      Join pds In listProductDetails On pd.Code Equals pds.Code
+                                      Join pp In listPriceDetails On pds.Code Equals pp.Code
                                           Select New XElement("GridItem",
                                       New XElement("Select", pd.Select),
                                       New XElement("SlNo", pp.SNo),
                                       New XElement("UPC", pp.Code),
-                                      New XElement("Description", pds.Description._Text))
+                                      New XElement("Description", pds.Description),
+                                      New XElement("Bound", BindProductPrice(pds, pd, pp)))
                                       )
+            itemsGrid.DataSource = listMasterItems
         Catch ex As Exception
             Utilities.WriteLog("Error while checking and setting data to grid. Error returned was ", True, True, ex)
         End Try

@@ -68,7 +68,7 @@ Partial Public Class MainForm
 
         For iLoop = 0 To iTotalLoop - 1
             Dim listItems As New List(Of MasterItems)
-            listItems.AddRange((From id In listMasterItems Select id Skip iLoop * 20 Take 20).ToList)
+            listItems.AddRange(listMasterItems.Skip(iLoop * 20).Take(20).ToList)
 
             ' Both workers get the same list instance for the batch.
             bgProduct.RunWorkerAsync(listItems)
@@ -88,7 +88,7 @@ Partial Public Class MainForm
             Dim listItems As New List(Of MasterItems)
             ' No Take here, so everything after the last full batch goes in, which is exactly
             ' iRemainder items.
-            listItems.AddRange((From id In listMasterItems Select id Skip iTotalLoop * 20).ToList)
+            listItems.AddRange(listMasterItems.Skip(iTotalLoop * 20).ToList)
 
             bgProduct.RunWorkerAsync(listItems)
             System.Windows.Forms.Application.DoEvents()
@@ -108,7 +108,9 @@ Partial Public Class MainForm
             ' Every detail with this code is dropped before the best entry is added, so each
             ' merged code appears once. If a code repeats in listBestProduct, the later entry
             ' wins.
-            listProductDetails = (From id In listProductDetails Where id.Code <> sBestCode).ToList
+            For iDetail As Integer = listProductDetails.Count - 1 To 0 Step -1
+                If listProductDetails(iDetail).Code = sBestCode Then listProductDetails.RemoveAt(iDetail)
+            Next
             listProductDetails.Add(product)
         Next
 

@@ -23,10 +23,57 @@ Partial Public Class MainForm
 
 #End Region
 
+#Region " Product "
+
+    Private Const GRID_COLUMN_SLNO As String = "SNo"
+    Private Const GRID_COLUMN_TYPE As String = "Type"
+    Private Const GRID_COLUMN_CODE As String = "Code"
+    Private Const GRID_COLUMN_ASIN As String = "ASIN"
+    Private Const GRID_COLUMN_ISBN As String = "ISBN"
+    Private Const GRID_COLUMN_UPC As String = "UPC"
+    Private Const GRID_COLUMN_SKU As String = "SKU"
+    Private Const GRID_COLUMN_TITLE As String = "Title"
+    Private Const GRID_COLUMN_SHIPPINGWEIGHT As String = "ShippingWeight"
+    Private Const GRID_COLUMN_NUMBEROFDISCS As String = "NumberOfDiscs"
+    Private Const GRID_COLUMN_FORMAT As String = "Format"
+    Private Const GRID_COLUMN_MANUFACTURER As String = "Manufacturer"
+    Private Const GRID_COLUMN_PUBLICATIONDATE As String = "PublicationDate"
+    Private Const GRID_COLUMN_RELEASEDATE As String = "ReleaseDate"
+    Private Const GRID_COLUMN_AUTHORS As String = "Author"
+    Private Const GRID_COLUMN_LANGUAGE As String = "Language"
+    Private Const GRID_COLUMN_PUBLISHER As String = "Publisher"
+    Private Const GRID_COLUMN_PRODDIMENSION As String = "Dimension"
+    Private Const GRID_COLUMN_SHIPPING As String = "ShippingInfo"
+    Private Const GRID_COLUMN_FEATURES As String = "Features"
+    Private Const GRID_COLUMN_DESCRIPTION As String = "Description"
+    Private Const GRID_COLUMN_TECHDETAILLINK As String = "TechDetailLink"
+    Private Const GRID_COLUMN_BABYREGISTRYLINK As String = "BabyRegistryLink"
+    Private Const GRID_COLUMN_WEDDINGREGISTRYLINK As String = "WeddingRegistryLink"
+    Private Const GRID_COLUMN_WISHLISTLINK As String = "WishListLink"
+    Private Const GRID_COLUMN_TELLAFRIENDLINK As String = "TellaFriendLink"
+    Private Const GRID_COLUMN_REVIEWPAGELINK As String = "ReviewPageLink"
+
+#End Region
+
 #Region " Amazon Marketplace "
 
 #Region " United States "
 
+    Private Const GRID_COLUMN_AMAZON_US_SALESRANK As String = "US_SalesRank"
+    Private Const GRID_COLUMN_AMAZON_US_LOW_NEW As String = "US_Lowest_NewPrice"
+    Private Const GRID_COLUMN_AMAZON_US_NEW_QUANTITY As String = "US_NewQty"
+    Private Const GRID_COLUMN_AMAZON_US_LOW_USED As String = "US_Lowest_UsedPrice"
+    Private Const GRID_COLUMN_AMAZON_US_USED_QUANTITY As String = "US_UsedQty"
+    Private Const GRID_COLUMN_AMAZON_US_LOW_LIKENEW As String = "US_Lowest_LikeNewPrice"
+    Private Const GRID_COLUMN_AMAZON_US_LIKENEW_QUANTITY As String = "US_LikeNewQty"
+    Private Const GRID_COLUMN_AMAZON_US_LOW_VERYGOOD As String = "US_Lowest_VeryGoodPrice"
+    Private Const GRID_COLUMN_AMAZON_US_VERYGOOD_QUANTITY As String = "US_VeryGoodQty"
+    Private Const GRID_COLUMN_AMAZON_US_LOW_GOOD As String = "US_Lowest_GoodPrice"
+    Private Const GRID_COLUMN_AMAZON_US_GOOD_QUANTITY As String = "US_GoodQty"
+    Private Const GRID_COLUMN_AMAZON_US_LOW_ACCEPTABLE As String = "US_Lowest_AcceptablePrice"
+    Private Const GRID_COLUMN_AMAZON_US_ACCEPTABLE_QUANTITY As String = "US_AcceptableQty"
+    Private Const GRID_COLUMN_AMAZON_US_LISTPRICE As String = "US_ListPrice"
+    Private Const GRID_COLUMN_AMAZON_US_OUR_PRICE As String = "US_OurPrice"
     Private Const GRID_COLUMN_AMAZON_US_HOME_PAGE As String = "US_Home_Page_URL"
     Private Const GRID_COLUMN_AMAZON_US_LARGE_IMAGE As String = "US_Large_Image_URL"
     Private Const GRID_COLUMN_AMAZON_US_REFRESH As String = "US_Refresh"
@@ -35,6 +82,21 @@ Partial Public Class MainForm
 
 #Region " United Kingdom "
 
+    Private Const GRID_COLUMN_AMAZON_UK_SALESRANK As String = "UK_SalesRank"
+    Private Const GRID_COLUMN_AMAZON_UK_LOW_NEW As String = "UK_Lowest_NewPrice"
+    Private Const GRID_COLUMN_AMAZON_UK_NEW_QUANTITY As String = "UK_NewQty"
+    Private Const GRID_COLUMN_AMAZON_UK_LOW_USED As String = "UK_Lowest_UsedPrice"
+    Private Const GRID_COLUMN_AMAZON_UK_USED_QUANTITY As String = "UK_UsedQty"
+    Private Const GRID_COLUMN_AMAZON_UK_LOW_LIKENEW As String = "UK_Lowest_LikeNewPrice"
+    Private Const GRID_COLUMN_AMAZON_UK_LIKENEW_QUANTITY As String = "UK_LikeNewQty"
+    Private Const GRID_COLUMN_AMAZON_UK_LOW_VERYGOOD As String = "UK_Lowest_VeryGoodPrice"
+    Private Const GRID_COLUMN_AMAZON_UK_VERYGOOD_QUANTITY As String = "UK_VeryGoodQty"
+    Private Const GRID_COLUMN_AMAZON_UK_LOW_GOOD As String = "UK_Lowest_GoodPrice"
+    Private Const GRID_COLUMN_AMAZON_UK_GOOD_QUANTITY As String = "UK_GoodQty"
+    Private Const GRID_COLUMN_AMAZON_UK_LOW_ACCEPTABLE As String = "UK_Lowest_AcceptablePrice"
+    Private Const GRID_COLUMN_AMAZON_UK_ACCEPTABLE_QUANTITY As String = "UK_AcceptableQty"
+    Private Const GRID_COLUMN_AMAZON_UK_LISTPRICE As String = "UK_ListPrice"
+    Private Const GRID_COLUMN_AMAZON_UK_OUR_PRICE As String = "UK_OurPrice"
     Private Const GRID_COLUMN_AMAZON_UK_HOME_PAGE As String = "UK_Home_Page_URL"
     Private Const GRID_COLUMN_AMAZON_UK_LARGE_IMAGE As String = "UK_Large_Image_URL"
     Private Const GRID_COLUMN_AMAZON_UK_REFRESH As String = "UK_Refresh"
@@ -43,6 +105,21 @@ Partial Public Class MainForm
 
 #Region " France "
 
+    Private Const GRID_COLUMN_AMAZON_FR_SALESRANK As String = "FR_SalesRank"
+    Private Const GRID_COLUMN_AMAZON_FR_LOW_NEW As String = "FR_Lowest_NewPrice"
+    Private Const GRID_COLUMN_AMAZON_FR_NEW_QUANTITY As String = "FR_NewQty"
+    Private Const GRID_COLUMN_AMAZON_FR_LOW_USED As String = "FR_Lowest_UsedPrice"
+    Private Const GRID_COLUMN_AMAZON_FR_USED_QUANTITY As String = "FR_UsedQty"
+    Private Const GRID_COLUMN_AMAZON_FR_LOW_LIKENEW As String = "FR_Lowest_LikeNewPrice"
+    Private Const GRID_COLUMN_AMAZON_FR_LIKENEW_QUANTITY As String = "FR_LikeNewQty"
+    Private Const GRID_COLUMN_AMAZON_FR_LOW_VERYGOOD As String = "FR_Lowest_VeryGoodPrice"
+    Private Const GRID_COLUMN_AMAZON_FR_VERYGOOD_QUANTITY As String = "FR_VeryGoodQty"
+    Private Const GRID_COLUMN_AMAZON_FR_LOW_GOOD As String = "FR_Lowest_GoodPrice"
+    Private Const GRID_COLUMN_AMAZON_FR_GOOD_QUANTITY As String = "FR_GoodQty"
+    Private Const GRID_COLUMN_AMAZON_FR_LOW_ACCEPTABLE As String = "FR_Lowest_AcceptablePrice"
+    Private Const GRID_COLUMN_AMAZON_FR_ACCEPTABLE_QUANTITY As String = "FR_AcceptableQty"
+    Private Const GRID_COLUMN_AMAZON_FR_LISTPRICE As String = "FR_ListPrice"
+    Private Const GRID_COLUMN_AMAZON_FR_OUR_PRICE As String = "FR_OurPrice"
     Private Const GRID_COLUMN_AMAZON_FR_HOME_PAGE As String = "FR_Home_Page_URL"
     Private Const GRID_COLUMN_AMAZON_FR_LARGE_IMAGE As String = "FR_Large_Image_URL"
     Private Const GRID_COLUMN_AMAZON_FR_REFRESH As String = "FR_Refresh"
@@ -51,6 +128,21 @@ Partial Public Class MainForm
 
 #Region " Germany "
 
+    Private Const GRID_COLUMN_AMAZON_DE_SALESRANK As String = "DE_SalesRank"
+    Private Const GRID_COLUMN_AMAZON_DE_LOW_NEW As String = "DE_Lowest_NewPrice"
+    Private Const GRID_COLUMN_AMAZON_DE_NEW_QUANTITY As String = "DE_NewQty"
+    Private Const GRID_COLUMN_AMAZON_DE_LOW_USED As String = "DE_Lowest_UsedPrice"
+    Private Const GRID_COLUMN_AMAZON_DE_USED_QUANTITY As String = "DE_UsedQty"
+    Private Const GRID_COLUMN_AMAZON_DE_LOW_LIKENEW As String = "DE_Lowest_LikeNewPrice"
+    Private Const GRID_COLUMN_AMAZON_DE_LIKENEW_QUANTITY As String = "DE_LikeNewQty"
+    Private Const GRID_COLUMN_AMAZON_DE_LOW_VERYGOOD As String = "DE_Lowest_VeryGoodPrice"
+    Private Const GRID_COLUMN_AMAZON_DE_VERYGOOD_QUANTITY As String = "DE_VeryGoodQty"
+    Private Const GRID_COLUMN_AMAZON_DE_LOW_GOOD As String = "DE_Lowest_GoodPrice"
+    Private Const GRID_COLUMN_AMAZON_DE_GOOD_QUANTITY As String = "DE_GoodQty"
+    Private Const GRID_COLUMN_AMAZON_DE_LOW_ACCEPTABLE As String = "DE_Lowest_AcceptablePrice"
+    Private Const GRID_COLUMN_AMAZON_DE_ACCEPTABLE_QUANTITY As String = "DE_AcceptableQty"
+    Private Const GRID_COLUMN_AMAZON_DE_LISTPRICE As String = "DE_ListPrice"
+    Private Const GRID_COLUMN_AMAZON_DE_OUR_PRICE As String = "DE_OurPrice"
     Private Const GRID_COLUMN_AMAZON_DE_HOME_PAGE As String = "DE_Home_Page_URL"
     Private Const GRID_COLUMN_AMAZON_DE_LARGE_IMAGE As String = "DE_Large_Image_URL"
     Private Const GRID_COLUMN_AMAZON_DE_REFRESH As String = "DE_Refresh"
@@ -59,6 +151,21 @@ Partial Public Class MainForm
 
 #Region " Japan "
 
+    Private Const GRID_COLUMN_AMAZON_JP_SALESRANK As String = "JP_SalesRank"
+    Private Const GRID_COLUMN_AMAZON_JP_LOW_NEW As String = "JP_Lowest_NewPrice"
+    Private Const GRID_COLUMN_AMAZON_JP_NEW_QUANTITY As String = "JP_NewQty"
+    Private Const GRID_COLUMN_AMAZON_JP_LOW_USED As String = "JP_Lowest_UsedPrice"
+    Private Const GRID_COLUMN_AMAZON_JP_USED_QUANTITY As String = "JP_UsedQty"
+    Private Const GRID_COLUMN_AMAZON_JP_LOW_LIKENEW As String = "JP_Lowest_LikeNewPrice"
+    Private Const GRID_COLUMN_AMAZON_JP_LIKENEW_QUANTITY As String = "JP_LikeNewQty"
+    Private Const GRID_COLUMN_AMAZON_JP_LOW_VERYGOOD As String = "JP_Lowest_VeryGoodPrice"
+    Private Const GRID_COLUMN_AMAZON_JP_VERYGOOD_QUANTITY As String = "JP_VeryGoodQty"
+    Private Const GRID_COLUMN_AMAZON_JP_LOW_GOOD As String = "JP_Lowest_GoodPrice"
+    Private Const GRID_COLUMN_AMAZON_JP_GOOD_QUANTITY As String = "JP_GoodQty"
+    Private Const GRID_COLUMN_AMAZON_JP_LOW_ACCEPTABLE As String = "JP_Lowest_AcceptablePrice"
+    Private Const GRID_COLUMN_AMAZON_JP_ACCEPTABLE_QUANTITY As String = "JP_AcceptableQty"
+    Private Const GRID_COLUMN_AMAZON_JP_LISTPRICE As String = "JP_ListPrice"
+    Private Const GRID_COLUMN_AMAZON_JP_OUR_PRICE As String = "JP_OurPrice"
     Private Const GRID_COLUMN_AMAZON_JP_HOME_PAGE As String = "JP_Home_Page_URL"
     Private Const GRID_COLUMN_AMAZON_JP_LARGE_IMAGE As String = "JP_Large_Image_URL"
     Private Const GRID_COLUMN_AMAZON_JP_REFRESH As String = "JP_Refresh"
@@ -67,6 +174,21 @@ Partial Public Class MainForm
 
 #Region " Canada "
 
+    Private Const GRID_COLUMN_AMAZON_CA_SALESRANK As String = "CA_SalesRank"
+    Private Const GRID_COLUMN_AMAZON_CA_LOW_NEW As String = "CA_Lowest_NewPrice"
+    Private Const GRID_COLUMN_AMAZON_CA_NEW_QUANTITY As String = "CA_NewQty"
+    Private Const GRID_COLUMN_AMAZON_CA_LOW_USED As String = "CA_Lowest_UsedPrice"
+    Private Const GRID_COLUMN_AMAZON_CA_USED_QUANTITY As String = "CA_UsedQty"
+    Private Const GRID_COLUMN_AMAZON_CA_LOW_LIKENEW As String = "CA_Lowest_LikeNewPrice"
+    Private Const GRID_COLUMN_AMAZON_CA_LIKENEW_QUANTITY As String = "CA_LikeNewQty"
+    Private Const GRID_COLUMN_AMAZON_CA_LOW_VERYGOOD As String = "CA_Lowest_VeryGoodPrice"
+    Private Const GRID_COLUMN_AMAZON_CA_VERYGOOD_QUANTITY As String = "CA_VeryGoodQty"
+    Private Const GRID_COLUMN_AMAZON_CA_LOW_GOOD As String = "CA_Lowest_GoodPrice"
+    Private Const GRID_COLUMN_AMAZON_CA_GOOD_QUANTITY As String = "CA_GoodQty"
+    Private Const GRID_COLUMN_AMAZON_CA_LOW_ACCEPTABLE As String = "CA_Lowest_AcceptablePrice"
+    Private Const GRID_COLUMN_AMAZON_CA_ACCEPTABLE_QUANTITY As String = "CA_AcceptableQty"
+    Private Const GRID_COLUMN_AMAZON_CA_LISTPRICE As String = "CA_ListPrice"
+    Private Const GRID_COLUMN_AMAZON_CA_OUR_PRICE As String = "CA_OurPrice"
     Private Const GRID_COLUMN_AMAZON_CA_HOME_PAGE As String = "CA_Home_Page_URL"
     Private Const GRID_COLUMN_AMAZON_CA_LARGE_IMAGE As String = "CA_Large_Image_URL"
     Private Const GRID_COLUMN_AMAZON_CA_REFRESH As String = "CA_Refresh"
@@ -80,7 +202,38 @@ Partial Public Class MainForm
 
 #End Region
 
+#Region " Grid Header And Colours "
+
+    Private Const GRID_HEADER_MAIN As String = "Product Details"
+    Private Const US_COLOR As String = "#1F4E79"
+    Private Const US_ALTERNATE_COLOR As String = "#DDEBF7"
+    Private Const UK_COLOR As String = "#7B2C2C"
+    Private Const UK_ALTERNATE_COLOR As String = "#F8E1E1"
+    Private Const FR_COLOR As String = "#2F5597"
+    Private Const FR_ALTERNATE_COLOR As String = "#E2E9F6"
+    Private Const DE_COLOR As String = "#595959"
+    Private Const DE_ALTERNATE_COLOR As String = "#EDEDED"
+    Private Const JP_COLOR As String = "#A5372B"
+    Private Const JP_ALTERNATE_COLOR As String = "#FBE5E1"
+    Private Const CA_COLOR As String = "#C00000"
+    Private Const CA_ALTERNATE_COLOR As String = "#FDE9E9"
+
+#End Region
+
+#Region " Grid Layout "
+
+    Private Shared ReadOnly GRID_LAYOUT_PATH As String = Utilities.APPDATA_PATH & "\Layout"
+    Private Shared ReadOnly DRABELIO_GRID_LAYOUT As String = GRID_LAYOUT_PATH & "\GridLayout.xml"
+
+#End Region
+
 #Region " Variables "
+
+    ''' <summary>
+    ''' Best-ranked products gathered by the price batches, merged into the product details once
+    ''' all batches have finished.
+    ''' </summary>
+    Private listBestProduct As New List(Of Proxy.ProductRequestService.Product)
 
     ''' <summary>
     ''' Filter flags and thresholds set in SaveConfiguration. They live only in memory and are not

@@ -12,6 +12,84 @@ Partial Public Class MainForm
 
 #Region " Events "
 
+    ''' <summary>
+    ''' Prepares the folder and configuration, checks the licence, then shows the saved settings,
+    ''' the grid columns and, when the licensing service names one, the download of a newer version.
+    ''' </summary>
+    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs)
+
+        If Not Directory.Exists(Utilities.APPDATA_PATH) Then Directory.CreateDirectory(Utilities.APPDATA_PATH)
+        If Not File.Exists(Utilities.CONFIG_PATH) Then CreateConfiguration()
+        If Not CheckLicense() Then End
+        LoadConfiguration()
+
+        listMasterItems = New List(Of MasterItems)
+        itemsGrid.DataSource = listMasterItems
+        InitializeGrid()
+        ShowColumnsBasedOnCountry()
+
+        Try
+            Dim sDownloadUrl As String = New Proxy.WebRequests().CheckAppVersion(Utilities.PRODUCTCODE_ON_LICENSESERVER, My.Application.Info.Version.ToString, Utilities.xmlDoc.SelectSingleNode("/Configuration/LICENSE_KEY").InnerText)
+            If sDownloadUrl <> "" Then
+                llblDownload.Tag = sDownloadUrl
+                llblDownload.Visible = True
+            End If
+        Catch ex As Exception
+            Utilities.WriteLog("Error while checking for a newer version. Error returned was ", False, False, ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Imports a text file of codes, typed by the selected radio button, and shows them in the grid.
+    ''' </summary>
+    Private Sub rbtnImport_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim ofd As New OpenFileDialog()
+        ofd.Filter = "Text files (*.txt)|*.txt"
+        If ofd.ShowDialog() <> DialogResult.OK Then Return
+        ImportTextFile(ofd.FileName)
+        itemsGrid.DataSource = listMasterItems
+    End Sub
+
+    ''' <summary>
+    ''' Ticks (Check all) or clears (Uncheck all) the Select cell of every row.
+    ''' </summary>
+    Private Sub CheckAll_Click(ByVal sender As Object, ByVal e As EventArgs)
+        For Each row As Telerik.WinControls.UI.GridViewRowInfo In itemsGrid.Rows
+            UpdateGridRow(row, sender Is rbtnCheckAll)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Exports the grid to an Excel file; the Select column is shown again afterwards.
+    ''' </summary>
+    Private Sub rbtnExport_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim exporter As New Telerik.WinControls.UI.Export.ExportToExcelML(itemsGrid)
+        AddHandler exporter.ExcelCellFormatting, AddressOf ExcelExporter_ExcelCellFormatting
+        ExportToExcel("MarketplaceResearch", exporter)
+        itemsGrid.Columns(GRID_COLUMN_SELECT).IsVisible = True
+    End Sub
+
+    ''' <summary>
+    ''' Saves the settings and gets the product and price details of every item on a thread of its
+    ''' own, since MainProcess waits on the background workers.
+    ''' </summary>
+    Private Sub rbtnGetData_Click(ByVal sender As Object, ByVal e As EventArgs)
+        SaveConfiguration()
+        listProductDetails = New List(Of Proxy.ProductRequestService.Product)
+        listPriceDetails = New List(Of MasterItems)
+        lblPleaseWait.Text = " Please wait while downloading data ..."
+        radWaitng.StartWaiting()
+        Dim mainThread As New System.Threading.Thread(Sub()
+                                                          MainProcess()
+                                                          Me.Invoke(Sub()
+                                                                        radWaitng.StopWaiting()
+                                                                        lblPleaseWait.Text = "Process completed successfully"
+                                                                    End Sub)
+                                                      End Sub)
+        mainThread.IsBackground = True
+        mainThread.Start()
+    End Sub
+
     Private Sub bgPrice_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
 
         Dim objListPriceDetails As New List(Of MasterItems)
@@ -21,7 +99,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub bgProduct_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
-        Dim objListProducts As New List(Of Product)
+        Dim objListProducts As New List(Of Proxy.ProductRequestService.Product)
         objListProducts = GetBaseProductDetails(DirectCast(e.Argument, List(Of MasterItems)))
         listProductDetails.AddRange(objListProducts)
         Application.DoEvents()
@@ -141,7 +219,7 @@ Partial Public Class MainForm
     ''' <remarks></remarks>
     Private Sub itemsGrid_CellClick(ByVal sender As System.Object, ByVal e As Telerik.WinControls.UI.GridViewCellEventArgs)
 
-        On Error Resume Next
+        Try
         If e.RowIndex < -1 Then
             Exit Sub
         End If
@@ -169,17 +247,18 @@ Partial Public Class MainForm
 
 
                 _RefreshgridItem = New XElement("RootGridItem", From a In listMasterItems _
-                                                 Join b In listProductDetails On a.Code Equals b.ASIN _
+                                                 Join b In listProductDetails On a.Code Equals b.Code _
                                                  Join c In priceDetails On a.Code Equals c.Code _
                                                  Select <GridItem>
-                                                            <%= From al In a %>
-                                                            <%= From bl In b %>
-                                                            <%= From cl In c %>
+                                                            <%= BindProductPrice(b, a, c) %>
                                                         </GridItem>)
+                itemsGrid.DataSource = listMasterItems
 
                 lblPleaseWait.Text = "Process completed successfully"
 
         End Select
+        Catch ex As Exception
+        End Try
 
     End Sub
 

@@ -59,7 +59,7 @@ Public Class Register
                 Dim registeredProduct As Boolean = False
                 Dim subscriptionType As String = "GCProductRegister"
                 Dim subscriptionPassword As String = "YOUR_SUBSCRIPTION_PASSWORD"
-                Dim registerService As New com.evvavio.licensing.Service
+                Dim registerService As New Proxy.com.evvavio.licensing.Service
                 registeredProduct = registerService.RegisterProduct(rtxtUser.Text, "", rtxtKey.Text, rtxtEmail.Text, subscriptionType, subscriptionPassword, 52, My.Computer.Name)
 
                 If registeredProduct = True Then

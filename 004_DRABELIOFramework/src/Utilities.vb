@@ -14,6 +14,10 @@ Public Class Utilities
     Public Shared APPSTARTUP_PATH As String = Application.StartupPath
     Public Shared CONFIG_PATH As String = Environment.GetEnvironmentVariable("APPDATA") & "\EvvaVio\Marketplace Research Tool\config.xml"
     ''' <summary>
+    ''' The loaded config.xml, shared by the main form and the registration dialog.
+    ''' </summary>
+    Public Shared xmlDoc As New System.Xml.XmlDocument
+    ''' <summary>
     ''' Shared initializers run in declaration order. APPDATA_PATH must stay above this line, and
     ''' APPSTARTUP_PATH above the image paths, or they are still Nothing when read.
     ''' </summary>
@@ -42,7 +46,7 @@ Public Class Utilities
         ASIN
     End Enum
 
-    Public Shared Sub WriteLog(ByVal Message As String, ByVal DisplayError As Boolean, Optional FormatMessages As Boolean = False, Optional Exception As Exception = Nothing)
+    Public Shared Sub WriteLog(ByVal Message As String, Optional ByVal DisplayError As Boolean = False, Optional FormatMessages As Boolean = False, Optional Exception As Exception = Nothing)
         ' Frame 1 is the direct caller, so the log names the method that called WriteLog. Calling
         ' through another helper would log the helper's name instead.
         Dim stackTrace As New StackTrace

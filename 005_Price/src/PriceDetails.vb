@@ -123,6 +123,7 @@ Public Class PriceDetails
         ElseIf Market = "CA" Then
             AmazonUrl = "https://ecs.amazonaws.ca/onca/soap?Service=AWSECommerceService"
         End If
+        AmazonUrl = If(System.Configuration.ConfigurationManager.AppSettings("AmazonUrl_" & Market), AmazonUrl)
         Try
             Dim SellerOffers As List(Of DRABELIO.Framework.Offers) = New List(Of DRABELIO.Framework.Offers)
             Dim AWS As AWSECommerceService = New AWSECommerceService()
@@ -1295,18 +1296,17 @@ Public Class PriceDetails
     ''' the value is left out. Any other flag combination returns an empty list.
     ''' </summary>
     Private Function SellerRankingFilterCondtion(ByVal PriceType As String, ByVal SellerOffers As List(Of DRABELIO.Framework.Offers)) As List(Of DRABELIO.Framework.Offers)
-        ' On Error Resume Next skips any failing statement. An exception inside one of the queries
-        ' therefore leaves ListOffers as the empty list created below, and the caller sees no
-        ' error.
-        On Error Resume Next
+        ' An exception inside one of the queries is caught and leaves ListOffers as the empty list
+        ' created below, and the caller sees no error.
         Dim ListOffers As List(Of DRABELIO.Framework.Offers) = New List(Of DRABELIO.Framework.Offers)()
+        Try
         If SellerStarRating = 1 And SellerTotalRating = 0 Then
             ' Sorted ascending by StarRating. Element 0, which FilterLowest stores as the lowest
             ' price, is therefore the offer with the lowest StarRating above the threshold.
             ListOffers = SellerOffers.Where(Function(Seller) Seller.Condition = PriceType And Seller.StarRating > SellerStarRatingValue).OrderBy(Function(Seller) Seller.StarRating).ToList()
         Else
             If SellerStarRating = 0 And SellerTotalRating = 2 Then
-                ListOffers = SellerOffers.Where(Function(Seller) Seller.Condition = PriceType And Seller.TotalRating > SellerStarRatingValue).OrderBy(Function(Seller) Seller.TotalRating).ToList()
+                ListOffers = SellerOffers.Where(Function(Seller) Seller.Condition = PriceType And Seller.TotalRating > SellerTotalRatingValue).OrderBy(Function(Seller) Seller.TotalRating).ToList()
             Else
 
                 If SellerStarRating = 1 And SellerTotalRating = 2 Then
@@ -1316,6 +1316,8 @@ Public Class PriceDetails
                 End If
             End If
         End If
+        Catch ex As Exception
+        End Try
 
 
         Return ListOffers

@@ -34,14 +34,14 @@ Public Class ProductsDetails
             Dim Isbns As List(Of MasterItems)
             Dim UPCs As List(Of MasterItems)
             Dim EANs As List(Of MasterItems)
-            ' Type is compared with the enum name as text. Items whose Type is not ISBN13, EAN
+            ' Type is compared with the enum name as text. Items whose Type is not ASIN, ISBN
             ' or UPC are never looked up.
-            Isbns = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.ISBN13.ToString).ToList()
+            Isbns = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.ASIN.ToString).ToList()
             ' Each code type gets its own database request and its own Amazon lookup for codes
             ' still missing.
-            If Isbns.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.ISBN13, Isbns, ProductRequestParameters))
-            EANs = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.EAN.ToString).ToList()
-            If EANs.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.EAN, EANs, ProductRequestParameters))
+            If Isbns.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.ASIN, Isbns, ProductRequestParameters))
+            EANs = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.ISBN.ToString).ToList()
+            If EANs.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.ISBN, EANs, ProductRequestParameters))
             UPCs = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.UPC.ToString).ToList()
             If UPCs.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.UPC, UPCs, ProductRequestParameters))
 
@@ -90,6 +90,7 @@ Public Class ProductsDetails
         Dim sURL As String = ""
         Dim NewProducts As New List(Of Proxy.ProductRequestService.Product)
         Dim url As String = "https://ecs.amazonaws.com/onca/soap?Service=AWSECommerceService"
+        url = If(System.Configuration.ConfigurationManager.AppSettings("AmazonUrl_US"), url)
         Try
             Dim Amazon As New AmazonProductAdvtApi.AWSECommerceService
             '--Required for ALl Web Services calls--
@@ -115,13 +116,13 @@ Public Class ProductsDetails
             For i As Integer = 0 To MissedItems.Count - 1
                 'Below to set IDType and SearchIndex
                 ItemLookupRequest.IdTypeSpecified = True
-                ' UPC items are looked up as UPC. EAN items are looked up as EAN when 13
-                ' characters long, otherwise as ISBN. Every other type, including ISBN13, is
+                ' UPC items are looked up as UPC. ISBN items are looked up as EAN when 13
+                ' characters long, otherwise as ISBN. Every other type, including ASIN, is
                 ' looked up as ASIN, and SearchIndex is not set for it.
                 If MissedItems(i).Type = Utilities.ITEM_CODES.UPC.ToString Then
                     ItemLookupRequest.IdType = AmazonProductAdvtApi.ItemLookupRequestIdType.UPC
                     ItemLookupRequest.SearchIndex = "All"
-                ElseIf MissedItems(i).Type = Utilities.ITEM_CODES.EAN.ToString Then
+                ElseIf MissedItems(i).Type = Utilities.ITEM_CODES.ISBN.ToString Then
                     If MissedItems(i).Code.Length = 13 Then
                         ItemLookupRequest.IdType = AmazonProductAdvtApi.ItemLookupRequestIdType.EAN
                     Else

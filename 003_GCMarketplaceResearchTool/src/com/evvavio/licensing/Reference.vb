@@ -11,7 +11,7 @@ Imports System.Xml.Serialization
 Namespace com.evvavio.licensing
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
-    Public Delegate Sub RegisterProductCompletedEventHandler(ByVal sender As Object, ByVal e As RegisterProductCompletedEventArgs)
+    Public Delegate Sub RegisterProductCompletedEventHandler(ByVal sender As Object, ByVal e As Proxy.com.evvavio.licensing.RegisterProductCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
     Public Delegate Sub RegisterProduct1CompletedEventHandler(ByVal sender As Object, ByVal e As RegisterProduct1CompletedEventArgs)
@@ -70,7 +70,7 @@ Namespace com.evvavio.licensing
     End Class
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5420")>  _
-    Public Delegate Sub ConnectWiseBlackBerryCompletedEventHandler(ByVal sender As Object, ByVal e As ConnectWiseBlackBerryCompletedEventArgs)
+    Public Delegate Sub ConnectWiseBlackBerryCompletedEventHandler(ByVal sender As Object, ByVal e As Proxy.com.evvavio.licensing.ConnectWiseBlackBerryCompletedEventArgs)
     
 End Namespace
 
