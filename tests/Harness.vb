@@ -22,6 +22,8 @@ Public NotInheritable Class Harness
     Public Shared ReadOnly Messages As New List(Of String)
     ''' <summary>Run once on the UI thread when the registration dialog is next open.</summary>
     Public Shared OnRegister As Action(Of Register)
+    ''' <summary>How many times a registration dialog was answered.</summary>
+    Public Shared RegisterOpened As Integer
 
     Private Shared uiControlValue As Control
     Private Shared ReadOnly answered As New HashSet(Of Form)
@@ -52,11 +54,18 @@ Public NotInheritable Class Harness
     End Function
 
     Public Shared Function Ui(Of T)(ByVal work As Func(Of T)) As T
-        Return CType(UiControl().Invoke(work), T)
+        Try
+            Return CType(UiControl().Invoke(work), T)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
     End Function
 
     Public Shared Sub Ui(ByVal work As Action)
-        UiControl().Invoke(work)
+        Ui(Function()
+               work()
+               Return True
+           End Function)
     End Sub
 
     ''' <summary>Closes each open message box after noting its text, and answers the registration dialog.</summary>
@@ -73,6 +82,7 @@ Public NotInheritable Class Harness
             If registerForm IsNot Nothing AndAlso registerForm.Visible AndAlso OnRegister IsNot Nothing Then
                 Dim answer As Action(Of Register) = OnRegister
                 OnRegister = Nothing
+                RegisterOpened += 1
                 registerForm.BeginInvoke(New MethodInvoker(Sub() answer(registerForm)))
             End If
         Next
@@ -123,6 +133,18 @@ Public NotInheritable Class Harness
             Thread.Sleep(200)
         Loop While DateTime.Now < until
         Return False
+    End Function
+
+    ''' <summary>Starts another instance of the stand-in services on a port of its own.</summary>
+    Public Shared Function StartServices(ByVal port As Integer, ByVal version As String) As Process
+        Dim program As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/Services/bin/Debug/net10.0/StandInServices.dll"))
+        Dim info As New ProcessStartInfo("dotnet", String.Format("""{0}"" --port {1} --access-key {2} --secret {3} --version {4} --store ""{5}""", program, port, AccessKey, SecretKey, version, Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".xml")))
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Dim services As Process = Process.Start(info)
+        Do Until services.StandardOutput.ReadLine().StartsWith("listening")
+        Loop
+        Return services
     End Function
 
     ''' <summary>Writes a text file of codes, one line each, and returns its path.</summary>

@@ -202,7 +202,7 @@ Partial Public Class MainForm
     Private Sub llblDownload_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         Dim strPath As String = Path.GetTempPath + "Installer.msi"
         Try
-            My.Computer.Network.DownloadFile(llblDownload.Tag, strPath, "", "", True, 10000, True)
+            My.Computer.Network.DownloadFile(llblDownload.Tag, strPath, "", "", False, 10000, True)
 
         Catch ex As Exception
             Return
