@@ -21,15 +21,6 @@ Public Class DataTests
         Return form
     End Function
 
-    Private Shared Sub Import(ByVal form As MainForm, ByVal type As RadRadioButtonElement, ByVal ParamArray codes() As String)
-        Dim path As String = Harness.CodesFile(codes)
-        Harness.Ui(Sub()
-                       type.ToggleState = ToggleState.On
-                       Harness.CallPrivate(form, "ImportTextFile", path)
-                       form.itemsGrid.DataSource = Harness.GetField(form, "listMasterItems")
-                   End Sub)
-    End Sub
-
     ''' <summary>Clicks Get data and waits until the status bar says the process completed.</summary>
     Private Shared Function GetData(ByVal form As MainForm) As List(Of MasterItems)
         Harness.Ui(Sub() form.rbtnGetData.PerformClick())
@@ -43,9 +34,9 @@ Public Class DataTests
         Dim asins As String() = {"B00SI00001", "B00SI00002", "B00SI00003", "B00SI00004", "B00SI00005", "B00SI00006", "B00SI00023", "B00SI00024", "B00SI00025", "B00SI00026"}
         Dim upcs As String() = {"610000000070", "610000000148", "610000000216", "610000000285", "610000000353", "620000000017", "620000000024", "620000000031"}
         Dim isbns As String() = {"1900000202", "9781900000215", "1900000229", "1900000237", "9781900000246", "1900000253", "1900000261"}
-        Import(form, form.radrbGeneric, asins)
-        Import(form, form.radrbUPC, upcs)
-        Import(form, form.radrbISBN, isbns)
+        Harness.Import(form, form.radrbGeneric, asins)
+        Harness.Import(form, form.radrbUPC, upcs)
+        Harness.Import(form, form.radrbISBN, isbns)
 
         Dim rows As List(Of MasterItems) = GetData(form)
 
@@ -74,7 +65,7 @@ Public Class DataTests
     <Fact>
     Public Sub GetData_MergesTheBestRankedAsinOfAnIsbn()
         Dim form As MainForm = StartWithKeys(Harness.SecretKey, "US")
-        Import(form, form.radrbISBN, "1900000113")
+        Harness.Import(form, form.radrbISBN, "1900000113")
 
         Dim row As MasterItems = GetData(form).Single()
 
@@ -86,7 +77,7 @@ Public Class DataTests
     <Fact>
     Public Sub SellerRatingFilter_TakesTheLowestPricesFromSellersAboveTheThreshold()
         Dim form As MainForm = StartWithKeys(Harness.SecretKey, "US")
-        Import(form, form.radrbGeneric, "B00SI00001")
+        Harness.Import(form, form.radrbGeneric, "B00SI00001")
         Dim unfiltered As MasterItems = GetData(form).Single()
         Assert.Equal({"$ 11.5", "$ 4.2", "$ 3", "$ 8.45"}, {unfiltered.US_Lowest_NewPrice, unfiltered.US_Lowest_GoodPrice, unfiltered.US_Lowest_AcceptablePrice, unfiltered.US_Lowest_VeryGoodPrice})
 
@@ -103,7 +94,7 @@ Public Class DataTests
     Public Sub ShippingWeight_IsReadFromTheDetailPage()
         Dim form As MainForm = StartWithKeys(Harness.SecretKey, "US")
         Harness.Ui(Sub() form.chkShippingWeight.Checked = True)
-        Import(form, form.radrbGeneric, "B00SI00011")
+        Harness.Import(form, form.radrbGeneric, "B00SI00011")
 
         Dim row As MasterItems = GetData(form).Single()
 
@@ -114,7 +105,7 @@ Public Class DataTests
     <Fact>
     Public Sub RefreshCell_FetchesTheRowsPricesAgain()
         Dim form As MainForm = StartWithKeys(Harness.SecretKey, "US")
-        Import(form, form.radrbGeneric, "B00SI00005")
+        Harness.Import(form, form.radrbGeneric, "B00SI00005")
         Dim row As MasterItems = GetData(form).Single()
         row.US_Lowest_NewPrice = "stale"
         row.US_SalesRank = 0
@@ -129,12 +120,12 @@ Public Class DataTests
     <Fact>
     Public Sub UnknownCodesAndAWrongSecret_LeaveRowsWithoutPrices()
         Dim form As MainForm = StartWithKeys(Harness.SecretKey, "US")
-        Import(form, form.radrbGeneric, "B00SI00099")
+        Harness.Import(form, form.radrbGeneric, "B00SI00099")
         Dim unknown As MasterItems = GetData(form).Single()
         Assert.Equal({"B00SI00099", Nothing, Nothing}, {unknown.Code, unknown.Title, unknown.US_Lowest_NewPrice})
 
         form = StartWithKeys("WRONGSECRET", "US")
-        Import(form, form.radrbGeneric, "B00SI00008")
+        Harness.Import(form, form.radrbGeneric, "B00SI00008")
         Dim refused As MasterItems = GetData(form).Single()
 
         Assert.Equal({"$ 0", "0"}, {refused.US_Lowest_NewPrice, refused.US_SalesRank.ToString})

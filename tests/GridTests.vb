@@ -10,11 +10,7 @@ Public Class GridTests
 
     Private Shared Function StartWithCodes(ByVal ParamArray codes() As String) As MainForm
         Dim form As MainForm = Harness.StartMainForm()
-        Dim path As String = Harness.CodesFile(codes)
-        Harness.Ui(Sub()
-                       Harness.CallPrivate(form, "ImportTextFile", path)
-                       form.itemsGrid.DataSource = Harness.GetField(form, "listMasterItems")
-                   End Sub)
+        Harness.Import(form, form.radrbGeneric, codes)
         Return form
     End Function
 

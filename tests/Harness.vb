@@ -147,6 +147,16 @@ Public NotInheritable Class Harness
         Return services
     End Function
 
+    ''' <summary>Imports the codes as the Import button does, typed by the given radio button.</summary>
+    Public Shared Sub Import(ByVal form As MainForm, ByVal type As Telerik.WinControls.UI.RadRadioButtonElement, ByVal ParamArray codes() As String)
+        Dim path As String = CodesFile(codes)
+        Ui(Sub()
+                       type.ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+                       CallPrivate(form, "ImportTextFile", path)
+                       form.itemsGrid.DataSource = GetField(form, "listMasterItems")
+                   End Sub)
+    End Sub
+
     ''' <summary>Writes a text file of codes, one line each, and returns its path.</summary>
     Public Shared Function CodesFile(ByVal ParamArray lines() As String) As String
         Dim path As String = IO.Path.GetTempFileName()
