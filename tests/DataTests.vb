@@ -1,6 +1,5 @@
 Imports DRABELIO.Framework
 Imports GC.MarketplaceResearchTool
-Imports Telerik.WinControls.Enumerations
 Imports Telerik.WinControls.UI
 
 ''' <summary>Get data against the stand-in services: products, prices per market, refresh, weight.</summary>

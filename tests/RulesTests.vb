@@ -1,6 +1,5 @@
 Imports DRABELIO.Framework
 Imports GC.MarketplaceResearchTool
-Imports Telerik.WinControls.Enumerations
 
 ''' <summary>Rules that the jobs rest on and that need no server.</summary>
 <Collection("Program")>
@@ -9,15 +8,9 @@ Public Class RulesTests
     <Fact>
     Public Sub ImportTextFile_ReadsBothLineFormsAndNumbersOnAcrossImports()
         Dim form As MainForm = Harness.StartMainForm()
-        Dim first As String = Harness.CodesFile("B00IMPORT1", "7,B00IMPORT2")
-        Dim second As String = Harness.CodesFile("9780000000001")
-        Dim items As List(Of MasterItems) = Harness.Ui(Function()
-                                                           form.radrbUPC.ToggleState = ToggleState.On
-                                                           Harness.CallPrivate(form, "ImportTextFile", first)
-                                                           form.radrbISBN.ToggleState = ToggleState.On
-                                                           Harness.CallPrivate(form, "ImportTextFile", second)
-                                                           Return CType(Harness.GetField(form, "listMasterItems"), List(Of MasterItems))
-                                                       End Function)
+        Harness.Import(form, form.radrbUPC, "B00IMPORT1", "7,B00IMPORT2")
+        Harness.Import(form, form.radrbISBN, "9780000000001")
+        Dim items As List(Of MasterItems) = Harness.Ui(Function() form.itemsGrid.Rows.Select(Function(r) CType(r.DataBoundItem, MasterItems)).ToList())
 
         Assert.Equal({"B00IMPORT1", "B00IMPORT2", "9780000000001"}, items.Select(Function(i) i.Code).ToArray())
         Assert.Equal({"1", "7", "3"}, items.Select(Function(i) i.SNo).ToArray())
@@ -28,12 +21,8 @@ Public Class RulesTests
     <Fact>
     Public Sub ImportTextFile_TypesCodesAsAsinWhenNeitherUpcNorIsbnIsChosen()
         Dim form As MainForm = Harness.StartMainForm()
-        Dim path As String = Harness.CodesFile("B00GENERIC")
-        Dim items As List(Of MasterItems) = Harness.Ui(Function()
-                                                           form.radrbGeneric.ToggleState = ToggleState.On
-                                                           Harness.CallPrivate(form, "ImportTextFile", path)
-                                                           Return CType(Harness.GetField(form, "listMasterItems"), List(Of MasterItems))
-                                                       End Function)
+        Harness.Import(form, form.radrbGeneric, "B00GENERIC")
+        Dim items As List(Of MasterItems) = CType(Harness.Ui(Function() Harness.GetField(form, "listMasterItems")), List(Of MasterItems))
 
         Assert.Equal("ASIN", items.Last().Type)
     End Sub
