@@ -55,7 +55,6 @@ namespace Telerik.WinControls
         internal string text = "";
         Image image;
         bool enabled = true;
-        Size minSize;
         internal Control Host;
         internal UI.RadRibbonBarGroup Group;
 
@@ -63,7 +62,6 @@ namespace Telerik.WinControls
         public string ToolTipText { get; set; }
         public Image Image { get => image; set { image = value; Push(c => { if (c is ButtonBase b) b.Image = value; }); } }
         public bool Enabled { get => enabled; set { enabled = value; Push(c => c.Enabled = value); } }
-        public Size MinSize { get => minSize; set { minSize = value; Push(c => { }); } }
 
         protected override void OnVisibilityChanged() => Push(c => c.Visible = Visibility == ElementVisibility.Visible);
 

@@ -31,11 +31,9 @@ namespace Telerik.WinControls.UI.Export.ExcelML
 
     public class ExcelCellFormattingEventArgs : EventArgs
     {
-        internal ExcelCellFormattingEventArgs(SingleStyleElement style, int row, int column) { ExcelStyleElement = style; GridRowIndex = row; GridColumnIndex = column; }
+        internal ExcelCellFormattingEventArgs(SingleStyleElement style) { ExcelStyleElement = style; }
         public SingleStyleElement ExcelStyleElement { get; }
         /// <summary>-1 for the header row.</summary>
-        public int GridRowIndex { get; }
-        public int GridColumnIndex { get; }
     }
 }
 
@@ -60,10 +58,10 @@ namespace Telerik.WinControls.UI.Export
         public void RunExport(string fileName)
         {
             var styles = new Dictionary<string, (string Id, List<BorderStyles> Borders)>();
-            string StyleOf(int row, GridViewColumn column)
+            string StyleOf()
             {
                 var style = new SingleStyleElement();
-                ExcelCellFormatting?.Invoke(this, new ExcelCellFormattingEventArgs(style, row, column.Index));
+                ExcelCellFormatting?.Invoke(this, new ExcelCellFormattingEventArgs(style));
                 var borders = style.Borders.GroupBy(b => b.PositionType).Select(g => g.Last()).ToList();
                 var key = string.Join(";", borders.Select(b => $"{b.PositionType} {b.LineStyle} {b.Weight} {Hex(b.Color)}"));
                 if (!styles.TryGetValue(key, out var s)) styles[key] = s = ("s" + (styles.Count + 21), borders);
@@ -71,11 +69,11 @@ namespace Telerik.WinControls.UI.Export
             }
 
             var columns = grid.VisibleColumns.ToList();
-            var header = columns.Select(c => (Value: (object)c.HeaderText, Style: StyleOf(-1, c))).ToList();
+            var header = columns.Select(c => (Value: (object)c.HeaderText, Style: StyleOf())).ToList();
             var exported = columns.Select((c, i) => (Column: c, Header: header[i])).Where(x => x.Column.IsVisible).ToList();
             var rows = new List<List<(object Value, string Style)>> { exported.Select(x => x.Header).ToList() };
             foreach (var row in grid.Rows)
-                rows.Add(exported.Select(x => (row.Cells[x.Column.Name].Value, StyleOf(row.Index, x.Column))).ToList());
+                rows.Add(exported.Select(x => (row.Cells[x.Column.Name].Value, StyleOf())).ToList());
 
             using (var w = XmlWriter.Create(fileName, new XmlWriterSettings { Indent = true }))
             {

@@ -87,10 +87,9 @@ namespace Telerik.WinControls.UI
             foreach (var item in Items.Where(i => i.Visibility == ElementVisibility.Visible))
             {
                 var c = item.Host;
-                var size = c is TextBoxBase ? new Size(item.MinSize.Width > 0 ? item.MinSize.Width : 130, c.PreferredSize.Height) : c.PreferredSize;
+                var size = c is TextBoxBase ? new Size(130, c.PreferredSize.Height) : c.PreferredSize;
                 if (c is ButtonBase b && b.Image != null)
                     size = new Size(Math.Max(size.Width, TextRenderer.MeasureText(b.Text, b.Font).Width + b.Image.Width + 20), Math.Max(size.Height, b.Image.Height + 8));
-                size = new Size(Math.Max(size.Width, item.MinSize.Width), Math.Max(size.Height, item.MinSize.Height));
                 if (y > top && y + size.Height > top + height) { x += width + 6; y = top; width = 0; }
                 c.SetBounds(x, y, size.Width, size.Height);
                 y += size.Height + 2;
