@@ -99,17 +99,27 @@ Public Class GridTests
     End Sub
 
     <Fact>
-    Public Sub LinkCellWithoutValue_DoesNothing()
-        Dim form As MainForm = StartWithCodes("L1")
+    Public Sub LinkCell_StartsItsValueWithTheSystemAndAnEmptyOneDoesNothing()
+        Dim form As MainForm = StartWithCodes("L1", "L2")
+        Dim marker As String = Path.GetTempFileName()
+        Dim script As String = Path.GetTempFileName()
+        File.Delete(marker)
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$@"" > """ & marker & """" & vbLf)
+        Process.Start("chmod", "+x """ & script & """").WaitForExit()
         Dim before As Integer = Harness.Messages.Count
         Dim status As String = Harness.Ui(Function()
+                                              Dim items As List(Of MasterItems) = CType(Harness.GetField(form, "listMasterItems"), List(Of MasterItems))
+                                              items(0).US_Home_Page_URL = script
+                                              form.itemsGrid.DataSource = items
                                               form.lblPleaseWait.Text = "unchanged"
+                                              form.itemsGrid.ClickCell(1, form.itemsGrid.Columns("US_Home_Page_URL").Index)
                                               form.itemsGrid.ClickCell(0, form.itemsGrid.Columns("US_Home_Page_URL").Index)
                                               Return form.lblPleaseWait.Text
                                           End Function)
 
         Assert.Equal("unchanged", status)
         Assert.Equal(before, Harness.Messages.Count)
+        Assert.True(Harness.WaitFor(Function() File.Exists(marker) AndAlso File.ReadAllText(marker).Trim() = "True", 10))
         Assert.True(File.Exists(Path.Combine(Application.StartupPath, "asinsample.txt")))
     End Sub
 

@@ -96,6 +96,7 @@ Public Class StartTests
         Dim form As MainForm = Harness.StartMainForm()
         Dim shown As String() = Harness.Ui(Function() {form.rtxtAccessKey.Text, form.rtxtSecretKey.Text, form.rtxtAssociateKey.Text, form.chkAmazonUS.Checked.ToString, form.chkAmazonUK.Checked.ToString, form.chkAmazonDE.Checked.ToString})
         Assert.Equal({"AK", "SK", "TAG", "False", "True", "True"}, shown)
+        Assert.DoesNotContain("Error while hiding columns", If(File.Exists(Utilities.LOG_FILE), File.ReadAllText(Utilities.LOG_FILE), ""))
 
         Harness.Ui(Sub()
                        form.rtxtAccessKey.Text = "AK2"

@@ -21,10 +21,10 @@ Partial Public Class MainForm
         If Not Directory.Exists(Utilities.APPDATA_PATH) Then Directory.CreateDirectory(Utilities.APPDATA_PATH)
         If Not File.Exists(Utilities.CONFIG_PATH) Then CreateConfiguration()
         If Not CheckLicense() Then End
-        LoadConfiguration()
 
         listMasterItems = New List(Of MasterItems)
         itemsGrid.DataSource = listMasterItems
+        LoadConfiguration()
         InitializeGrid()
         ShowColumnsBasedOnCountry()
 
