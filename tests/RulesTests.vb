@@ -16,6 +16,10 @@ Public Class RulesTests
         Assert.Equal({"1", "7", "3"}, items.Select(Function(i) i.SNo).ToArray())
         Assert.Equal({"UPC", "UPC", "ISBN"}, items.Select(Function(i) i.Type).ToArray())
         Assert.All(items, Sub(i) Assert.True(i.Select))
+
+        Harness.Ui(Sub() Harness.CallPrivate(form, "ImportTextFile", Path.Combine(Path.GetTempPath(), "no-such-codes.txt")))
+        Assert.Equal(3, CType(Harness.Ui(Function() Harness.GetField(form, "listMasterItems")), List(Of MasterItems)).Count)
+        Assert.StartsWith("Error while importing the file", Harness.Messages.Last())
     End Sub
 
     <Fact>
@@ -100,6 +104,22 @@ Public Class RulesTests
         Assert.Equal(42D, row.US_SalesRank)
         Assert.Equal("01/05/2011", row.PublicationDate)
         Assert.Equal("spring 2011", row.ReleaseDate)
+
+        Dim withoutProduct As New MasterItems With {.Code = "C2"}
+        Harness.Ui(Sub() Harness.CallPrivate(form, "BindProductPrice", Nothing, withoutProduct, priceItem))
+        Assert.Equal("$ 19.99", withoutProduct.US_Lowest_NewPrice)
+    End Sub
+
+    <Fact>
+    Public Sub FindMissedRows_ReturnsTheItemsThatHaveNoPrice()
+        Dim form As MainForm = Harness.StartMainForm()
+        Dim items As New List(Of MasterItems) From {New MasterItems With {.Code = "P1"}, New MasterItems With {.Code = "P2"}}
+        Dim prices As New List(Of MasterItems) From {New MasterItems With {.Code = "P1"}}
+        Harness.Ui(Sub() Harness.SetField(form, "listProductDetails", New List(Of Proxy.ProductRequestService.Product)))
+
+        Dim missed As List(Of MasterItems) = CType(Harness.Ui(Function() Harness.CallPrivate(form, "FindMissedRows", items, prices)), List(Of MasterItems))
+
+        Assert.Equal({"P2"}, missed.Select(Function(i) i.Code).ToArray())
     End Sub
 
     <Fact>

@@ -24,6 +24,8 @@ Partial Public Class MainForm
     Private Sub ImportTextFile(ByVal TextFilePath As String)
         On Error Resume Next
         Dim objStreamReader As New StreamReader(TextFilePath)
+        ' A file that is missing, locked or unreadable is reported and nothing is imported.
+        If Err.Number <> 0 Then Utilities.WriteLog("Error while importing the file. Error returned was ", True, True, Err.GetException) : Exit Sub
         ' UPC wins over ISBN, and ASIN (generic) is used when neither is on; every line in the
         ' file gets this one type.
         Dim itemType As String = CStr(IIf(radrbUPC.ToggleState <> Enumerations.ToggleState.Off, Utilities.ITEM_CODES.UPC.ToString, IIf(radrbISBN.ToggleState <> Enumerations.ToggleState.Off, Utilities.ITEM_CODES.ISBN.ToString, Utilities.ITEM_CODES.ASIN.ToString)))
@@ -99,11 +101,10 @@ Partial Public Class MainForm
         Try
             'If no item is in Price details then return all product items
             If PriceDetails.Count = 0 Then Return MasterPrductitems
-            ' An item is kept only when no entry in listProductDetails has a Code equal to its
-            ' Code.
+            ' An item is kept only when no entry in PriceDetails has a Code equal to its Code.
             objList =
                             (From pd In MasterPrductitems _
-                             Group Join priceDet In listProductDetails On pd.Code Equals priceDet.Code Into details = Group _
+                             Group Join priceDet In PriceDetails On pd.Code Equals priceDet.Code Into details = Group _
                              Where details.Count = 0 Select pd).ToList
 
         Catch ex As Exception

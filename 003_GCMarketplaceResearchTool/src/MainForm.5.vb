@@ -138,14 +138,14 @@ Partial Public Class MainForm
             MasterItem.PublicationDate = If(ProductItem.PublicationDate Is Nothing, "", Convert.ToDateTime(ProductItem.PublicationDate).ToString(Utilities.DEFAULT_DATE_FORMAT))
         Catch ex As Exception
             ' If the value cannot be read as a date, it is kept exactly as received instead of
-            ' being dropped.
-            MasterItem.PublicationDate = ProductItem.PublicationDate
+            ' being dropped; without a ProductItem the field keeps its value.
+            If ProductItem IsNot Nothing Then MasterItem.PublicationDate = ProductItem.PublicationDate
         End Try
        
         Try
             MasterItem.ReleaseDate = If(ProductItem.ReleaseDate Is Nothing, "", Convert.ToDateTime(ProductItem.ReleaseDate).ToString(Utilities.DEFAULT_DATE_FORMAT))
         Catch ex As Exception
-            MasterItem.ReleaseDate = ProductItem.ReleaseDate
+            If ProductItem IsNot Nothing Then MasterItem.ReleaseDate = ProductItem.ReleaseDate
         End Try
        
         Try

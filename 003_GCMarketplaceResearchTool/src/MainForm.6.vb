@@ -101,9 +101,8 @@ Partial Public Class MainForm
 
         'if got best list, remove that from product detail and try to add best extra product details 
         For Each product As Proxy.ProductRequestService.Product In listBestProduct
-            ' Exit For ends the whole merge at the first entry with no code, so any later best
-            ' products are not applied.
-            If product.Code Is Nothing Then Exit For
+            ' An entry with no code is skipped; later best products are still applied.
+            If product.Code Is Nothing Then Continue For
             Dim sBestCode As String = product.Code
             ' Every detail with this code is dropped before the best entry is added, so each
             ' merged code appears once. If a code repeats in listBestProduct, the later entry
@@ -192,7 +191,7 @@ Partial Public Class MainForm
 
             sfd.CheckPathExists = True
             sfd.DefaultExt = "xls"
-            sfd.Filter = "*.xls| Excel files *.xls"
+            sfd.Filter = "Excel files *.xls|*.xls"
             sfd.FileName = FileName
             ' Nothing means the user cancelled. The catch also returns Nothing, so callers cannot
             ' tell a cancel from a failure.

@@ -205,6 +205,7 @@ Partial Public Class MainForm
             My.Computer.Network.DownloadFile(llblDownload.Tag, strPath, "", "", False, 10000, True)
 
         Catch ex As Exception
+            Utilities.WriteLog("Error while downloading the installer. Error returned was ", True, True, ex)
             Return
         End Try
         Process.Start(strPath)
@@ -220,7 +221,7 @@ Partial Public Class MainForm
     Private Sub itemsGrid_CellClick(ByVal sender As System.Object, ByVal e As Telerik.WinControls.UI.GridViewCellEventArgs)
 
         Try
-        If e.RowIndex < -1 Then
+        If e.RowIndex < 0 Then
             Exit Sub
         End If
 
@@ -263,6 +264,16 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
+    ''' Each grid image is loaded from its file once and shared by every cell that shows it.
+    ''' </summary>
+    Private gridImages As New Dictionary(Of String, Image)
+
+    Private Function GridImage(ByVal ImagePath As String) As Image
+        If Not gridImages.ContainsKey(ImagePath) Then gridImages.Add(ImagePath, Image.FromFile(ImagePath))
+        Return gridImages(ImagePath)
+    End Function
+
+    ''' <summary>
     ''' This method is used to format the grid cells
     ''' </summary>
     ''' <param name="sender"></param>
@@ -274,33 +285,33 @@ Partial Public Class MainForm
 
         Select Case e.Column.Name
             Case GRID_COLUMN_TECHDETAILLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_TECHNICALDETAILS_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_TECHNICALDETAILS_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Technical Details Link"
             Case GRID_COLUMN_BABYREGISTRYLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_BABY_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_BABY_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Baby Registry Link"
             Case GRID_COLUMN_WEDDINGREGISTRYLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_WEDDING_REGISTRY_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_WEDDING_REGISTRY_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Wedding Registry Link"
             Case GRID_COLUMN_WISHLISTLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_WISHLIST_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_WISHLIST_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Wish list Link"
             Case GRID_COLUMN_TELLAFRIENDLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_TELL_A_FRIEND_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_TELL_A_FRIEND_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Tell a Friend Link"
             Case GRID_COLUMN_REVIEWPAGELINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_REVIEW_PAGE_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_REVIEW_PAGE_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Review Page Link"
             Case GRID_COLUMN_AMAZON_US_HOME_PAGE, GRID_COLUMN_AMAZON_UK_HOME_PAGE, GRID_COLUMN_AMAZON_FR_HOME_PAGE, GRID_COLUMN_AMAZON_DE_HOME_PAGE, GRID_COLUMN_AMAZON_JP_HOME_PAGE, GRID_COLUMN_AMAZON_CA_HOME_PAGE
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_HOME_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_HOME_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Open Details Page"
 
             Case GRID_COLUMN_AMAZON_US_LARGE_IMAGE, GRID_COLUMN_AMAZON_UK_LARGE_IMAGE, GRID_COLUMN_AMAZON_FR_LARGE_IMAGE, GRID_COLUMN_AMAZON_DE_LARGE_IMAGE, GRID_COLUMN_AMAZON_JP_LARGE_IMAGE, GRID_COLUMN_AMAZON_CA_LARGE_IMAGE
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_LARGE_IMAGE_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_LARGE_IMAGE_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Open Large Image Page"
 
             Case GRID_COLUMN_AMAZON_US_REFRESH, GRID_COLUMN_AMAZON_UK_REFRESH, GRID_COLUMN_AMAZON_FR_REFRESH, GRID_COLUMN_AMAZON_DE_REFRESH, GRID_COLUMN_AMAZON_JP_REFRESH, GRID_COLUMN_AMAZON_CA_REFRESH
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = Image.FromFile(Utilities.IMAGE_REFRESH_18x18)
+                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_REFRESH_18x18)
                 CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Refresh"
         End Select
 

@@ -69,8 +69,9 @@ Public Class Utilities
                 Telerik.WinControls.RadMessageBox.Show(Message, "<html><size=11><b><font=Calibri><color=#91B90B> " & Utilities.PROJECT_NAME & "</b>", MessageBoxButtons.OK, Telerik.WinControls.RadMessageIcon.Info)
             Else
                 ' With an exception, its message is appended in a second styled span after the
-                ' caller's text, and the dialog uses the error icon.
-                Telerik.WinControls.RadMessageBox.Show(Message & "<html><span style=""font-size:12;font-family:Calibri;"">" & vbCrLf & "Details of the error is logged and displayed below." & vbCrLf & vbCrLf & Exception.Message & "</span>", "<html><size=11><b><font=Calibri><color=#91B90B> " & Utilities.PROJECT_NAME & "</b>", MessageBoxButtons.OK, Telerik.WinControls.RadMessageIcon.Error)
+                ' caller's text, and the dialog uses the error icon. The html marker leads the text,
+                ' whether or not FormatMessages has already put it there.
+                Telerik.WinControls.RadMessageBox.Show(If(FormatMessages, "", "<html>") & Message & "<span style=""font-size:12;font-family:Calibri;"">" & vbCrLf & "Details of the error is logged and displayed below." & vbCrLf & vbCrLf & Exception.Message & "</span>", "<html><size=11><b><font=Calibri><color=#91B90B> " & Utilities.PROJECT_NAME & "</b>", MessageBoxButtons.OK, Telerik.WinControls.RadMessageIcon.Error)
             End If
 
         End If
