@@ -145,4 +145,29 @@ Public Class DataTests
         Assert.Equal("", requests.CheckAppVersion("52", "9.9.0.0", ""))
     End Sub
 
+    ''' <summary>Looks the ASINs up on Amazon as ProductsDetails does for codes the database lacks.</summary>
+    Private Shared Function LookUpMissed(ByVal associateTag As String, ByVal ParamArray asins() As String) As List(Of Proxy.ProductRequestService.Product)
+        Directory.CreateDirectory(Utilities.APPDATA_PATH)
+        Dim details As New Products.ProductsDetails With {.sAmazonAccessKey = Harness.AccessKey, .sAmazonSecretKey = Harness.SecretKey, .sAmazonAssociateKey = associateTag}
+        Return details.ProcessMissedItemRequest(asins.Select(Function(a) New MasterItems With {.Code = a, .Type = "ASIN"}).ToList(), False)
+    End Function
+
+    <Fact>
+    Public Sub ProcessMissedItemRequest_LeavesOutAnItemWhoseLookupFails()
+        ' The tag's limit in the catalogue throttles the second lookup, which follows at once.
+        Dim products As List(Of Proxy.ProductRequestService.Product) = LookUpMissed("slow-20", "B00SI00003", "B00SI00004")
+
+        Assert.Equal({"B00SI00003"}, products.Select(Function(p) p.Code).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ProcessMissedItemRequest_ReadsTheFieldsAfterFewOrNoItemLinks()
+        Dim products As List(Of Proxy.ProductRequestService.Product) = LookUpMissed("tag-20", "B00SI00009", "B00SI00010")
+
+        Assert.Equal({"Lodestone Games", "Beacon Electronics"}, products.Select(Function(p) p.Publisher).ToArray())
+        Assert.All(products, Sub(p) Assert.False(String.IsNullOrEmpty(p.Description)))
+        Assert.EndsWith("/AddToBabyRegistry", products(0).BabyRegistryLink)
+        Assert.Null(products(0).WishListLink)
+    End Sub
+
 End Class

@@ -151,19 +151,18 @@ Public Class ProductsDetails
                         ItemLookupResponse = Amazon.ItemLookup(ItemLookup)
                         Exit Do
                     Catch ex As Exception
-                        ' Once the retries run out, the function ends here and returns Nothing
-                        ' instead of NewProducts. Products built for earlier items are then
-                        ' neither saved nor returned.
-                        If attempt_number = max_attempts Then Exit Function
+                        ' Once the retries run out, no later item is looked up. Products built
+                        ' for earlier items are still saved and returned.
+                        If attempt_number = max_attempts Then Exit For
                         attempt_number = attempt_number + 1
                         ' Only failures whose message contains WSE101 are retried, after a 5
                         ' second pause, for up to max_attempts retries (six calls in all). Any
-                        ' other failure leaves the loop at once.
+                        ' other failure skips the item at once and adds nothing for it.
                         If ex.Message.Contains("WSE101") Then
                             System.Threading.Thread.Sleep(5000)
                             Continue Do
                         Else
-                            Exit Do
+                            Continue For
                         End If
                     End Try
                 Loop
@@ -228,16 +227,15 @@ Public Class ProductsDetails
                             If Not String.IsNullOrEmpty(Amazonitem.CustomerReviews.TotalReviews) Then NewProduct.NumberOfReviews = Amazonitem.CustomerReviews.TotalReviews
                             If Not String.IsNullOrEmpty(Amazonitem.CustomerReviews.AverageRating) Then NewProduct.AverageReview = Amazonitem.CustomerReviews.AverageRating
                         End If
-                        If Not IsDBNull(Amazonitem.ItemLinks) Then
-                            ' Links are read by fixed position 0 to 5. A response with fewer
-                            ' links throws, and every field set after this point is skipped
-                            ' for the item.
-                            If Not String.IsNullOrEmpty(Amazonitem.ItemLinks(0).URL) Then NewProduct.TechDetailLink = Amazonitem.ItemLinks(0).URL
-                            If Not String.IsNullOrEmpty(Amazonitem.ItemLinks(1).URL) Then NewProduct.BabyRegistryLink = Amazonitem.ItemLinks(1).URL
-                            If Not String.IsNullOrEmpty(Amazonitem.ItemLinks(2).URL) Then NewProduct.WeddingRegistryLink = Amazonitem.ItemLinks(2).URL
-                            If Not String.IsNullOrEmpty(Amazonitem.ItemLinks(3).URL) Then NewProduct.WishListLink = Amazonitem.ItemLinks(3).URL
-                            If Not String.IsNullOrEmpty(Amazonitem.ItemLinks(4).URL) Then NewProduct.TellaFriendLink = Amazonitem.ItemLinks(4).URL
-                            If Not String.IsNullOrEmpty(Amazonitem.ItemLinks(5).URL) Then NewProduct.ReviewPageLink = Amazonitem.ItemLinks(5).URL
+                        If Amazonitem.ItemLinks IsNot Nothing Then
+                            ' Links are read by fixed position 0 to 5. A position beyond the
+                            ' links in the response leaves its link unset.
+                            If Amazonitem.ItemLinks.Length > 0 AndAlso Not String.IsNullOrEmpty(Amazonitem.ItemLinks(0).URL) Then NewProduct.TechDetailLink = Amazonitem.ItemLinks(0).URL
+                            If Amazonitem.ItemLinks.Length > 1 AndAlso Not String.IsNullOrEmpty(Amazonitem.ItemLinks(1).URL) Then NewProduct.BabyRegistryLink = Amazonitem.ItemLinks(1).URL
+                            If Amazonitem.ItemLinks.Length > 2 AndAlso Not String.IsNullOrEmpty(Amazonitem.ItemLinks(2).URL) Then NewProduct.WeddingRegistryLink = Amazonitem.ItemLinks(2).URL
+                            If Amazonitem.ItemLinks.Length > 3 AndAlso Not String.IsNullOrEmpty(Amazonitem.ItemLinks(3).URL) Then NewProduct.WishListLink = Amazonitem.ItemLinks(3).URL
+                            If Amazonitem.ItemLinks.Length > 4 AndAlso Not String.IsNullOrEmpty(Amazonitem.ItemLinks(4).URL) Then NewProduct.TellaFriendLink = Amazonitem.ItemLinks(4).URL
+                            If Amazonitem.ItemLinks.Length > 5 AndAlso Not String.IsNullOrEmpty(Amazonitem.ItemLinks(5).URL) Then NewProduct.ReviewPageLink = Amazonitem.ItemLinks(5).URL
                         End If
 
                         Try
@@ -293,7 +291,7 @@ Public Class ProductsDetails
                                 ' Only the first offer is used, and the text depends only on
                                 ' WillShipInternational. A Boolean's ToString is never empty,
                                 ' so the check above always passes.
-                                If Not String.IsNullOrEmpty(ExpShip.ToString) Then NewProduct.ShippingInfo = IIf(Amazonitem.Offers.Offer(0).OfferAttributes.WillShipInternational = True, "International Shipping ", " No Shipping")
+                                If Not String.IsNullOrEmpty(ExpShip.ToString) Then NewProduct.ShippingInfo = IIf(Amazonitem.Offers.Offer(0).OfferAttributes.WillShipInternational = True, "International Shipping ", " Domestic Shipping")
                             End If
 
                         Catch ex As Exception

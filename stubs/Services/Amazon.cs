@@ -26,6 +26,7 @@ sealed class Amazon(XElement catalogue, string accessKey, string secret, string 
     {
         if (action != "ItemLookup") throw new SoapFault("soap:Client", $"The operation {action} is not served here.");
         CheckSignature(envelope.Element(Program.Soap + "Header"));
+        CheckRate(body.Element(N + "AssociateTag")?.Value.Trim());
         var shared = body.Element(N + "Shared");
         var requests = body.Elements(N + "Request").ToList();
         if (requests.Count == 0) requests.Add(shared ?? new XElement(N + "Request"));
@@ -41,6 +42,21 @@ sealed class Amazon(XElement catalogue, string accessKey, string secret, string 
         if (Value("AWSAccessKeyId") != accessKey || expected == null || Value("Signature") != expected)
             throw new SoapFault("soap:Client", "SignatureDoesNotMatch: the request signature does not match the signature computed from the access key, the secret and the timestamp.");
     }
+
+    /// <summary>An associate tag with a Limit in the catalogue may send one request per its interval; a quicker one is throttled.</summary>
+    void CheckRate(string? tag)
+    {
+        if (catalogue.Elements("Limit").FirstOrDefault(l => (string?)l.Attribute("tag") == tag) is not { } limit) return;
+        lock (lastRequest)
+        {
+            var now = DateTime.UtcNow;
+            if (lastRequest.TryGetValue(tag!, out var last) && (now - last).TotalMilliseconds < (int)limit.Attribute("ms")!)
+                throw new SoapFault("soap:Server", $"RequestThrottled: requests for {tag} are coming in too fast; slow down.");
+            lastRequest[tag!] = now;
+        }
+    }
+
+    readonly Dictionary<string, DateTime> lastRequest = new();
 
     /// <summary>One Items block: the request's fields, each missing one taken from Shared.</summary>
     XElement Items(string market, XElement request, XElement? shared)
@@ -78,7 +94,7 @@ sealed class Amazon(XElement catalogue, string accessKey, string secret, string 
         return E("Item",
             E("ASIN", asin),
             E("DetailPageURL", $"{baseUrl}detail/{market}/{asin}"),
-            E("ItemLinks", Links.Select(l => E("ItemLink", E("Description", l), E("URL", links + l.Replace(" ", ""))))),
+            (int?)item.Attribute("links") == 0 ? null : E("ItemLinks", Links.Take((int?)item.Attribute("links") ?? Links.Length).Select(l => E("ItemLink", E("Description", l), E("URL", links + l.Replace(" ", ""))))),
             inMarket.Attribute("rank") is { } rank ? E("SalesRank", rank.Value) : null,
             E("LargeImage", E("URL", $"{baseUrl}images/{market}/{asin}.jpg")),
             E("ItemAttributes", AttributeOrder.SelectMany(name => Attribute(market, item, inMarket, name))),
