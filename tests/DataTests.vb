@@ -71,6 +71,7 @@ Public Class DataTests
         Assert.Equal("B00SI00002", row.ASIN)
         Assert.EndsWith("(Hardcover)", row.Title)
         Assert.Equal(1520D, row.US_SalesRank)
+        Assert.Equal({"$ 24.5", "$ 12", "$ 6.5"}, {row.US_Lowest_NewPrice, row.US_Lowest_GoodPrice, row.US_Lowest_AcceptablePrice})
     End Sub
 
     <Fact>
@@ -143,6 +144,19 @@ Public Class DataTests
         Assert.False(requests.RegisterProduct("Jane", "", "ABCDEF-GHIJKL-MNOPQR-STUVWX-YZABC", "jane@example.com", "user", "pass", 52, "pc"))
         Assert.Equal(Harness.ServicesUrl & "downloads/Installer.msi", requests.CheckAppVersion("52", "1.0.0.0", ""))
         Assert.Equal("", requests.CheckAppVersion("52", "9.9.0.0", ""))
+    End Sub
+
+    <Fact>
+    Public Sub PriceRequest_ReturnsEachItemOnceWithTheFiguresOfAllItsOffers()
+        Directory.CreateDirectory(Utilities.APPDATA_PATH)
+        Dim price As New Price.PriceDetails With {.AmazonAccessKey = Harness.AccessKey, .AmazonSecretKey = Harness.SecretKey, .AmazonAssociateKey = "tag-20", .GetAmazonUS = True}
+        price.ListProductCodes = New List(Of MasterItems) From {New MasterItems With {.Code = "B00SI00003", .Type = "ASIN"}, New MasterItems With {.Code = "610000000070", .Type = "UPC"}, New MasterItems With {.Code = "9781900000215", .Type = "ISBN"}}
+
+        Dim items As List(Of MasterItems) = price.PriceRequest()
+
+        Assert.Equal({"610000000070", "B00SI00003", "9781900000215"}, items.Select(Function(i) i.Code).ToArray())
+        Assert.Equal(3D, items(1).US_VeryGoodQty)
+        Assert.Equal({"1100", "1450"}, {items(0).US_Lowest_LikeNewPrice, items(2).US_Lowest_LikeNewPrice})
     End Sub
 
 End Class

@@ -70,6 +70,9 @@ Public Class RulesTests
         Assert.Equal("0", item.US_Lowest_GoodPrice)
         Assert.Equal(0D, item.US_GoodQty)
         Assert.Equal("300", item.US_Lowest_AcceptablePrice)
+
+        price.FilterLowest(New List(Of Offers) From {New Offers With {.Condition = "good", .Price = 650, .StarRating = 4.6}, New Offers With {.Condition = "good", .Price = 550, .StarRating = 4.9}}, "US", "X2")
+        Assert.Equal("550", item.US_Lowest_GoodPrice)
     End Sub
 
     <Fact>

@@ -19,8 +19,8 @@ Public Class PriceDetails
     Public GetAmazonCA As Boolean
     ''' <summary>
     ''' SellerStarRating = 1 and SellerTotalRating = 2 are the switches that
-    ''' SellerRankingFilterCondtion checks, and the two Value fields hold the thresholds. Any of the
-    ''' four above zero turns the rating filter on in FilterLowest.
+    ''' SellerRankingFilterCondtion checks, and the two Value fields hold the thresholds. Either
+    ''' switch above zero turns the rating filter on in FilterLowest.
     ''' </summary>
     Public SellerStarRating As Integer
     Public SellerTotalRating As Integer
@@ -55,7 +55,9 @@ Public Class PriceDetails
         Catch ex As Exception
             Utilities.WriteLog("Error returned was ", False, False, ex)
         End Try
-        Return listReturnMasterItems
+        ' Each GetPriceFromAmazon call returns the whole instance-wide list, so an entry comes back
+        ' once per code type looked up; Distinct keeps each entry once.
+        Return listReturnMasterItems.Distinct().ToList()
     End Function
     ''' <summary>
     ''' Splits this type's codes into two arrays and sends them to each selected market in turn, in
@@ -182,10 +184,11 @@ Public Class PriceDetails
             ItemLookupRequest.ConditionSpecified = True
             ItemLookupRequest.Condition = Condition.All
             ItemLookup.Shared = ItemLookupRequest
-            ' Retries without limit. An exception whose message contains WSE101 waits 5 seconds
-            ' and sends the same batch again. Any other exception is logged and leaves Lookup as
-            ' the fresh response created above, whose Items is Nothing, so the method returns at
-            ' the check below.
+            ' An exception whose message contains WSE101 waits 5 seconds and sends the same batch
+            ' again, up to 5 times. Any other exception, or a sixth WSE101, is logged and leaves
+            ' Lookup as the fresh response created above, whose Items is Nothing, so the method
+            ' returns at the check below.
+            Dim attempt_number As Integer = 0
             While True
                 Try
                     ' The first request is always sent; the second is added only when
@@ -200,7 +203,8 @@ Public Class PriceDetails
                     End If
                     Exit While
                 Catch ex As Exception
-                    If ex.Message.Contains("WSE101") Then
+                    If ex.Message.Contains("WSE101") And attempt_number < 5 Then
+                        attempt_number = attempt_number + 1
                         Thread.Sleep(5000)
                     Else
                         Utilities.WriteLog(" Error occurs when creating the request/respone. Error is:", False, False, ex)
@@ -239,9 +243,10 @@ Public Class PriceDetails
                                 Dim opr As MasterItems = If(itemMasterList.Count = 0, New MasterItems(), itemMasterList(0))
                                 ' Code is set to the first input code equal to the item's ASIN,
                                 ' ISBN, EAN or UPC, or to Nothing when none matches. FilterLowest
-                                ' later finds the entry by this Code, so an entry whose Code
-                                ' differs from EANCode receives no offer figures. A missing
-                                ' ItemAttributes throws here, and the item is logged and skipped.
+                                ' later finds the entry by this Code and the ASIN, so an entry
+                                ' whose Code differs from EANCode receives no offer figures. A
+                                ' missing ItemAttributes throws here, and the item is logged and
+                                ' skipped.
                                 Dim productCode As String = ListProductCodes.Where(Function(Update) Update.Code = SelectedItem.ASIN Or Update.Code = SelectedItem.ItemAttributes.ISBN Or Update.Code = SelectedItem.ItemAttributes.EAN Or Update.Code = SelectedItem.ItemAttributes.UPC).Select(Function(Update) Update.Code).FirstOrDefault()
                                 opr.Code = productCode
                                 opr.ASIN = SelectedItem.ASIN
@@ -510,8 +515,8 @@ Public Class PriceDetails
                                 ' ISBN. EANCode keeps the last candidate tried even when none
                                 ' matched. A Nothing EAN throws in the fallback, and the item is
                                 ' logged and skipped after its market fields were already stored.
-                                ' UPC lookups match none of these branches, so EANCode keeps its
-                                ' value from the previous item, or "" for the first.
+                                ' ISBN lookups take the EAN when no code equals the ISBN, as for
+                                ' a 13-digit ISBN; UPC lookups take the UPC.
                                 If SearchCode = "EAN" Then
                                     itemMasterList = ListProductCodes.Where(Function(EAN) EAN.Code = SelectedItem.ItemAttributes.EAN).ToList()
                                     EANCode = SelectedItem.ItemAttributes.EAN
@@ -527,6 +532,9 @@ Public Class PriceDetails
                                 ElseIf SearchCode = Utilities.ITEM_CODES.ISBN.ToString() Then
                                     itemMasterList = ListProductCodes.Where(Function(ISBN) ISBN.Code = SelectedItem.ItemAttributes.ISBN).ToList()
                                     EANCode = SelectedItem.ItemAttributes.ISBN
+                                    If itemMasterList.Count = 0 Then EANCode = SelectedItem.ItemAttributes.EAN
+                                ElseIf SearchCode = Utilities.ITEM_CODES.UPC.ToString() Then
+                                    EANCode = SelectedItem.ItemAttributes.UPC
                                 ElseIf SearchCode = Utilities.ITEM_CODES.ASIN.ToString() Then
                                     itemMasterList = ListProductCodes.Where(Function(ISBN) ISBN.Code = SelectedItem.ASIN).ToList()
                                     EANCode = SelectedItem.ASIN
@@ -579,6 +587,9 @@ Public Class PriceDetails
                                         For i As Integer = 2 To CInt(SelectedItem.Offers.TotalOfferPages)
                                             ItemLookupRequest.OfferPage = i
                                             Try
+                                                ' The batch is sent again for page i, and this
+                                                ' item of that answer gives the page's offers.
+                                                SelectedItem = AWS.ItemLookup(ItemLookup).Items(j).Item.First(Function(PageItem) PageItem.ASIN = SelectedItem.ASIN)
                                                 For k1 As Integer = 0 To SelectedItem.Offers.Offer.Length - 1
                                                     Try
                                                         Dim offer As New DRABELIO.Framework.Offers()
@@ -609,7 +620,7 @@ Public Class PriceDetails
                                 ' SellerOffers gathers the offers of one item only. It is handed
                                 ' to FilterLowest and cleared before the next item, so offers
                                 ' never carry over between items.
-                                FilterLowest(SellerOffers, Market, EANCode)
+                                FilterLowest(SellerOffers, Market, EANCode, SelectedItem.ASIN)
                                 SellerOffers.Clear()
                             End If
                         Catch ex As Exception
@@ -659,8 +670,8 @@ Public Class PriceDetails
                         ' Each member is either kept or removed from listMasterItems by its ASIN.
                         ' Example for US, with group ranks 120, 45 and 0: SalesRank is 45 because
                         ' zero ranks are left out of Min. The 120 and 0 members are removed. The
-                        ' 45 member stays only if it is the sole entry in the whole of
-                        ' listMasterItems with US_SalesRank 45; otherwise it is removed as well.
+                        ' 45 member stays; when several members hold 45, only the first of them
+                        ' (ItemASIN) stays.
                         ' ItemCode comes from the first member with any non-zero rank, and
                         ' ItemASIN from the first member holding the minimum, so the two can come
                         ' from different members.
@@ -689,10 +700,10 @@ Public Class PriceDetails
                                         Else
 
                                             ' This count runs over all of listMasterItems, not
-                                            ' only this group. An equal minimum rank on any other
-                                            ' entry therefore removes this member too.
+                                            ' only this group, so the member named by ItemASIN is
+                                            ' kept even when other entries share its rank.
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.US_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Then
+                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
                                                 listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
@@ -705,7 +716,7 @@ Public Class PriceDetails
                                             listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.UK_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Then
+                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
                                                 listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
@@ -718,7 +729,7 @@ Public Class PriceDetails
                                             listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.CA_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Then
+                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
                                                 listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
@@ -731,7 +742,7 @@ Public Class PriceDetails
                                             listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.FR_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Then
+                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
                                                 listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
@@ -744,7 +755,7 @@ Public Class PriceDetails
                                             listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.DE_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Then
+                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
                                                 listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
@@ -757,7 +768,7 @@ Public Class PriceDetails
                                             listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.JP_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Then
+                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
                                                 listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
@@ -801,19 +812,20 @@ Public Class PriceDetails
     End Sub
     ''' <summary>
     ''' Rewrites the offer-based figures of one market on the first listMasterItems entry whose Code
-    ''' equals Code. It returns without change when no entry matches. New and used counts and prices
-    ''' are replaced only while a rating filter is set; otherwise the OfferSummary values stored
-    ''' earlier stay. Mint, very good, good and acceptable figures are always recomputed from
+    ''' equals Code and, when ASIN is given, whose ASIN equals ASIN, as the ASINs of one ISBN or
+    ''' UPC share its Code. It returns without change when no entry matches. New and used counts
+    ''' and prices are replaced only while a rating filter is set; otherwise the OfferSummary values
+    ''' stored earlier stay. Mint, very good, good and acceptable figures are always recomputed from
     ''' SellerOffers, filtered or not.
     ''' </summary>
-    Public Sub FilterLowest(ByVal SellerOffers As List(Of DRABELIO.Framework.Offers), ByVal Market As String, ByVal Code As String)
+    Public Sub FilterLowest(ByVal SellerOffers As List(Of DRABELIO.Framework.Offers), ByVal Market As String, ByVal Code As String, Optional ByVal ASIN As String = Nothing)
         Try
             Dim UsedOffers As List(Of DRABELIO.Framework.Offers)
             Dim VeryGoodOffers As List(Of DRABELIO.Framework.Offers)
             Dim GoodOffers As List(Of DRABELIO.Framework.Offers)
             Dim AcceptableOffers As List(Of DRABELIO.Framework.Offers)
             Dim FilterMasterItems As List(Of MasterItems) = New List(Of MasterItems)()
-            FilterMasterItems = listMasterItems.Where(Function(ItemCode) ItemCode.Code = Code).ToList()
+            FilterMasterItems = listMasterItems.Where(Function(ItemCode) ItemCode.Code = Code And (ASIN Is Nothing Or ItemCode.ASIN = ASIN)).ToList()
 
             Dim SellerNewOffers As List(Of DRABELIO.Framework.Offers)
 
@@ -821,12 +833,11 @@ Public Class PriceDetails
                 Return
             End If
 
-            ' The rating filter counts as set when any of the four settings is above zero.
-            ' SellerRankingFilterCondtion, however, only acts on the flag pairs (1, 0), (0, 2) and
-            ' (1, 2) for SellerStarRating and SellerTotalRating. Example: SellerStarRatingValue =
-            ' 4.5 with both flags at 0 switches the filter on here but returns no offers, so every
-            ' filtered count and price below becomes 0.
-            If SellerStarRating > 0 Or SellerTotalRating > 0 Or SellerStarRatingValue > 0 Or SellerTotalRatingValue > 0 Then
+            ' The rating filter counts as set when either switch is above zero, and
+            ' SellerRankingFilterCondtion acts on the flag pairs (1, 0), (0, 2) and (1, 2) for
+            ' SellerStarRating and SellerTotalRating. A threshold value alone, with both flags at 0,
+            ' leaves the filter off.
+            If SellerStarRating > 0 Or SellerTotalRating > 0 Then
                 SellerNewOffers = (SellerRankingFilterCondtion("new", SellerOffers))
                 Select Case Market
                     Case "US"
@@ -837,7 +848,7 @@ Public Class PriceDetails
                         End Try
                         Try
                             ' Each lowest price in this method is element 0 of the list as it
-                            ' comes. That is response order without a filter and rating order with
+                            ' comes. That is response order without a filter and price order with
                             ' one. No price sort happens here, and an empty list gives 0.
                             FilterMasterItems(0).US_Lowest_NewPrice = If(SellerNewOffers.Count > 0, SellerNewOffers(0).Price, 0)
                         Catch ex As Exception
@@ -905,7 +916,7 @@ Public Class PriceDetails
 
             '' This will calculate the used qty and minimum used price
 
-            If SellerStarRating > 0 Or SellerTotalRating > 0 Or SellerStarRatingValue > 0 Or SellerTotalRatingValue > 0 Then
+            If SellerStarRating > 0 Or SellerTotalRating > 0 Then
                 UsedOffers = (SellerRankingFilterCondtion("used", SellerOffers))
                 Select Case Market
                     Case "US"
@@ -981,7 +992,7 @@ Public Class PriceDetails
 
             ' The "mint" subcondition is stored in the LikeNew fields. Unlike new and used, this
             ' figure is also computed without a rating filter.
-            If SellerStarRating > 0 Or SellerTotalRating > 0 Or SellerStarRatingValue > 0 Or SellerTotalRatingValue > 0 Then
+            If SellerStarRating > 0 Or SellerTotalRating > 0 Then
                 UsedOffers = (SellerRankingFilterCondtion("mint", SellerOffers))
             Else
                 UsedOffers = SellerOffers.Where(Function(Seller) Seller.Condition = "mint").ToList()
@@ -1056,7 +1067,7 @@ Public Class PriceDetails
                     End Try
             End Select
 
-            If SellerStarRating > 0 Or SellerTotalRating > 0 Or SellerStarRatingValue > 0 Or SellerTotalRatingValue > 0 Then
+            If SellerStarRating > 0 Or SellerTotalRating > 0 Then
                 VeryGoodOffers = SellerRankingFilterCondtion("verygood", SellerOffers)
             Else
                 VeryGoodOffers = SellerOffers.Where(Function(Seller) Seller.Condition = "verygood").ToList()
@@ -1130,7 +1141,7 @@ Public Class PriceDetails
                     End Try
             End Select
 
-            If SellerStarRating > 0 Or SellerTotalRating > 0 Or SellerStarRatingValue > 0 Or SellerTotalRatingValue > 0 Then
+            If SellerStarRating > 0 Or SellerTotalRating > 0 Then
                 GoodOffers = SellerRankingFilterCondtion("good", SellerOffers)
             Else
                 GoodOffers = SellerOffers.Where(Function(Seller) Seller.Condition = "good").ToList()
@@ -1204,7 +1215,7 @@ Public Class PriceDetails
                     End Try
             End Select
 
-            If SellerStarRating > 0 Or SellerTotalRating > 0 Or SellerStarRatingValue > 0 Or SellerTotalRatingValue > 0 Then
+            If SellerStarRating > 0 Or SellerTotalRating > 0 Then
                 AcceptableOffers = SellerRankingFilterCondtion("acceptable", SellerOffers)
             Else
                 AcceptableOffers = SellerOffers.Where(Function(Seller) Seller.Condition = "acceptable").ToList()
@@ -1301,8 +1312,8 @@ Public Class PriceDetails
         Dim ListOffers As List(Of DRABELIO.Framework.Offers) = New List(Of DRABELIO.Framework.Offers)()
         Try
         If SellerStarRating = 1 And SellerTotalRating = 0 Then
-            ' Sorted ascending by StarRating. Element 0, which FilterLowest stores as the lowest
-            ' price, is therefore the offer with the lowest StarRating above the threshold.
+            ' Sorted ascending by StarRating. The sort by Price below then puts the cheapest offer
+            ' above the threshold at element 0, which FilterLowest stores as the lowest price.
             ListOffers = SellerOffers.Where(Function(Seller) Seller.Condition = PriceType And Seller.StarRating > SellerStarRatingValue).OrderBy(Function(Seller) Seller.StarRating).ToList()
         Else
             If SellerStarRating = 0 And SellerTotalRating = 2 Then
@@ -1310,12 +1321,13 @@ Public Class PriceDetails
             Else
 
                 If SellerStarRating = 1 And SellerTotalRating = 2 Then
-                    ' Sorted by TotalRating first, then by StarRating; FilterLowest reads element
-                    ' 0 of this order.
+                    ' Sorted by TotalRating first, then by StarRating; the sort by Price below
+                    ' keeps this order only among equal prices. FilterLowest reads element 0.
                     ListOffers = SellerOffers.Where(Function(Seller) Seller.Condition = PriceType And Seller.StarRating > SellerStarRatingValue And Seller.TotalRating > SellerTotalRatingValue).OrderBy(Function(Seller) Seller.TotalRating).ThenBy(Function(Seller) Seller.StarRating).ToList()
                 End If
             End If
         End If
+        ListOffers = ListOffers.OrderBy(Function(Seller) Seller.Price).ToList()
         Catch ex As Exception
         End Try
 
