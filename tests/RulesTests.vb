@@ -118,7 +118,6 @@ Public Class RulesTests
         Dim form As MainForm = Harness.StartMainForm()
         Dim items As New List(Of MasterItems) From {New MasterItems With {.Code = "P1"}, New MasterItems With {.Code = "P2"}}
         Dim prices As New List(Of MasterItems) From {New MasterItems With {.Code = "P1"}}
-        Harness.Ui(Sub() Harness.SetField(form, "listProductDetails", New List(Of Proxy.ProductRequestService.Product)))
 
         Dim missed As List(Of MasterItems) = CType(Harness.Ui(Function() Harness.CallPrivate(form, "FindMissedRows", items, prices)), List(Of MasterItems))
 
