@@ -16,14 +16,27 @@ Public Class WebRequests
         MyRequest.CodeList = CodeList
         MyRequest.CodeType = CodeType
         ' Credentials travel inside the request object rather than on the client.
-        Dim listProducts As List(Of ProductRequestService.Product) = objServiceClient.ProductDataItemRequest(MyRequest)
-
-        Return listProducts
+        ' The client is closed after the reply, or aborted when the call fails, so no channel stays open.
+        Try
+            Dim listProducts As List(Of ProductRequestService.Product) = objServiceClient.ProductDataItemRequest(MyRequest)
+            objServiceClient.Close()
+            Return listProducts
+        Catch
+            objServiceClient.Abort()
+            Throw
+        End Try
     End Function
     Public Function AddNewProducts(ByVal NewProducts As List(Of ProductRequestService.Product)) As String
         ' No credentials are sent with this request.
         Dim objServiceClient2 As New ServiceClient
-        Return objServiceClient2.AddNewItems(NewProducts)
+        Try
+            Dim Result As String = objServiceClient2.AddNewItems(NewProducts)
+            objServiceClient2.Close()
+            Return Result
+        Catch
+            objServiceClient2.Abort()
+            Throw
+        End Try
     End Function
 
 
