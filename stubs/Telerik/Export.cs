@@ -33,7 +33,6 @@ namespace Telerik.WinControls.UI.Export.ExcelML
     {
         internal ExcelCellFormattingEventArgs(SingleStyleElement style) { ExcelStyleElement = style; }
         public SingleStyleElement ExcelStyleElement { get; }
-        /// <summary>-1 for the header row.</summary>
     }
 }
 
