@@ -4,7 +4,7 @@ Imports GC.MarketplaceResearchTool
 Imports Telerik.WinControls.UI.Export
 Imports Telerik.WinControls.UI.Export.ExcelML
 
-''' <summary>The ribbon and grid jobs: select, market columns, layout, export, links.</summary>
+''' <summary>The ribbon and the grid: select, market columns, layout, export, links.</summary>
 <Collection("Program")>
 Public Class GridTests
 

@@ -1,7 +1,7 @@
 Imports DRABELIO.Framework
 Imports GC.MarketplaceResearchTool
 
-''' <summary>Rules that the jobs rest on and that need no server.</summary>
+''' <summary>Rules that the program rests on and that need no server.</summary>
 <Collection("Program")>
 Public Class RulesTests
 
