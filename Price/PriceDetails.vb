@@ -224,7 +224,7 @@ Public Class PriceDetails
             ' throws on Length and is dropped by the empty Catch without a log line.
             For j As Integer = 0 To Lookup.Items.Length - 1
                 Try
-                    For k As Integer = 0 To CInt(Lookup.Items(j).Item.Length) - 1
+                    For k As Integer = 0 To Lookup.Items(j).Item.Length - 1
                         Try
                             SelectedItem = Lookup.Items(j).Item(k)
                             ' SearchCode is the name of the Shared IdType (EAN, ISBN, UPC or
