@@ -675,7 +675,7 @@ Public Class PriceDetails
                         ' ItemCode comes from the first member with any non-zero rank, and
                         ' ItemASIN from the first member holding the minimum, so the two can come
                         ' from different members.
-                        For Each FirstSalesRank As MasterItems In grp(m).Group
+                        For Each GroupMember As MasterItems In grp(m).Group
                             ' Without a rank, the first member of the group is kept and every
                             ' other ASIN in the group is removed, and ItemCode and ItemASIN both
                             ' come from that first member. SalesRank is untyped (Object), which
@@ -685,8 +685,8 @@ Public Class PriceDetails
                                 Dim FirstItem As MasterItems = grp(m).Group.Select(Function(GroupItem) GroupItem).First
                                 Dim FirstASIN As String = FirstItem.ASIN
                                 Dim FirstCode As String = FirstItem.Code
-                                If FirstASIN <> FirstSalesRank.ASIN Then
-                                    listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                If FirstASIN <> GroupMember.ASIN Then
+                                    listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                 End If
                                 ItemCode = FirstCode
                                 ItemASIN = FirstASIN
@@ -695,83 +695,83 @@ Public Class PriceDetails
                                     Case "US"
                                         ItemCode = grp(m).Group.Where(Function(c) c.US_SalesRank <> 0).[Select](Function(c) c).First.Code
                                         ItemASIN = grp(m).Group.Where(Function(c) c.US_SalesRank = SalesRank).[Select](Function(c) c).First.ASIN
-                                        If SalesRank <> FirstSalesRank.US_SalesRank Then
-                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                        If SalesRank <> GroupMember.US_SalesRank Then
+                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                         Else
 
                                             ' This count runs over all of listMasterItems, not
                                             ' only this group, so the member named by ItemASIN is
                                             ' kept even when other entries share its rank.
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.US_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
+                                            If itemCount = 1 Or GroupMember.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
-                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                             End If
                                         End If
                                     Case "UK"
                                         ItemCode = grp(m).Group.Where(Function(c) c.UK_SalesRank <> 0).[Select](Function(c) c).First.Code
                                         ItemASIN = grp(m).Group.Where(Function(c) c.UK_SalesRank = SalesRank).[Select](Function(c) c).First.ASIN
-                                        If SalesRank <> FirstSalesRank.UK_SalesRank Then
-                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                        If SalesRank <> GroupMember.UK_SalesRank Then
+                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.UK_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
+                                            If itemCount = 1 Or GroupMember.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
-                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                             End If
                                         End If
                                     Case "CA"
                                         ItemCode = grp(m).Group.Where(Function(c) c.CA_SalesRank <> 0).[Select](Function(c) c).First.Code
                                         ItemASIN = grp(m).Group.Where(Function(c) c.CA_SalesRank = SalesRank).[Select](Function(c) c).First.ASIN
-                                        If SalesRank <> FirstSalesRank.CA_SalesRank Then
-                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                        If SalesRank <> GroupMember.CA_SalesRank Then
+                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.CA_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
+                                            If itemCount = 1 Or GroupMember.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
-                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                             End If
                                         End If
                                     Case "FR"
                                         ItemCode = grp(m).Group.Where(Function(c) c.FR_SalesRank <> 0).[Select](Function(c) c).First.Code
                                         ItemASIN = grp(m).Group.Where(Function(c) c.FR_SalesRank = SalesRank).[Select](Function(c) c).First.ASIN
-                                        If SalesRank <> FirstSalesRank.FR_SalesRank Then
-                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                        If SalesRank <> GroupMember.FR_SalesRank Then
+                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.FR_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
+                                            If itemCount = 1 Or GroupMember.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
-                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                             End If
                                         End If
                                     Case "DE"
                                         ItemCode = grp(m).Group.Where(Function(c) c.DE_SalesRank <> 0).[Select](Function(c) c).First.Code
                                         ItemASIN = grp(m).Group.Where(Function(c) c.DE_SalesRank = SalesRank).[Select](Function(c) c).First.ASIN
-                                        If SalesRank <> FirstSalesRank.DE_SalesRank Then
-                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                        If SalesRank <> GroupMember.DE_SalesRank Then
+                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.DE_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
+                                            If itemCount = 1 Or GroupMember.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
-                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                             End If
                                         End If
                                     Case "JP"
                                         ItemCode = grp(m).Group.Where(Function(c) c.JP_SalesRank <> 0).[Select](Function(c) c).First.Code
                                         ItemASIN = grp(m).Group.Where(Function(c) c.JP_SalesRank = SalesRank).[Select](Function(c) c).First.ASIN
-                                        If SalesRank <> FirstSalesRank.JP_SalesRank Then
-                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                        If SalesRank <> GroupMember.JP_SalesRank Then
+                                            listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                         Else
                                             Dim itemCount As Integer = listMasterItems.Where(Function(Codes) Codes.JP_SalesRank = SalesRank).Count
-                                            If itemCount = 1 Or FirstSalesRank.ASIN = ItemASIN Then
+                                            If itemCount = 1 Or GroupMember.ASIN = ItemASIN Then
                                                 Continue For
                                             Else
-                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> FirstSalesRank.ASIN).ToList()
+                                                listMasterItems = listMasterItems.Where(Function(FilterASIN) FilterASIN.ASIN <> GroupMember.ASIN).ToList()
                                             End If
                                         End If
                                 End Select
