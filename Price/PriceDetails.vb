@@ -67,14 +67,14 @@ Public Class PriceDetails
     ''' </summary>
     Private Function GetPriceFromAmazon(ByVal CodeType As String) As List(Of MasterItems)
         Try
-            Dim TotalItems As Integer
+            Dim FirstHalfCount As Integer
             ' The split size is taken from the count of all codes, not only this type. Example: 7
             ' codes of which 5 are UPC gives Ceiling(3.5) = 4, so 4 UPC codes go to the first
             ' array and 1 to the second. With only 3 UPC codes, all 3 go first, the second array
             ' is empty, and ProcessBatchRequest sends a single request.
-            TotalItems = Math.Ceiling(ListProductCodes.Count / 2)
-            Dim FirstHalf = ListProductCodes.Where(Function(x) x.Type = CodeType).ToList().Select(Function(n) n.Code).Take(TotalItems).ToArray()
-            Dim SecondHalf = ListProductCodes.Where(Function(x) x.Type = CodeType).ToList().Select(Function(n) n.Code).Skip(TotalItems).ToArray()
+            FirstHalfCount = Math.Ceiling(ListProductCodes.Count / 2)
+            Dim FirstHalf = ListProductCodes.Where(Function(x) x.Type = CodeType).ToList().Select(Function(n) n.Code).Take(FirstHalfCount).ToArray()
+            Dim SecondHalf = ListProductCodes.Where(Function(x) x.Type = CodeType).ToList().Select(Function(n) n.Code).Skip(FirstHalfCount).ToArray()
             If GetAmazonUS = True Then
                 ProcessBatchRequest(FirstHalf, SecondHalf, "US", CodeType)
             End If
