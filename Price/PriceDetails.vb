@@ -636,11 +636,11 @@ Public Class PriceDetails
                 ' member, because listMasterItems holds one entry per ASIN. As a result, the
                 ' best-rank step below only acts for ISBN and UPC lookups, where several ASINs can
                 ' share one code. A CodeType of ISBN13 also groups by ASIN.
-                Dim grp = listMasterItems.GroupBy(Function(row) row.ASIN, Function(Group1, group) New With {.Group1 = Group1, .Group = group})
+                Dim grp = listMasterItems.GroupBy(Function(row) row.ASIN, Function(GroupKey, group) New With {.GroupKey = GroupKey, .Group = group})
                 If CodeType = Utilities.ITEM_CODES.ISBN.ToString() Then
-                    grp = listMasterItems.GroupBy(Function(row) row.ISBN, Function(Group1, group) New With {.Group1 = Group1, .Group = group})
+                    grp = listMasterItems.GroupBy(Function(row) row.ISBN, Function(GroupKey, group) New With {.GroupKey = GroupKey, .Group = group})
                 ElseIf CodeType = Utilities.ITEM_CODES.UPC.ToString() Then
-                    grp = listMasterItems.GroupBy(Function(row) row.UPC, Function(Group1, group) New With {.Group1 = Group1, .Group = group})
+                    grp = listMasterItems.GroupBy(Function(row) row.UPC, Function(GroupKey, group) New With {.GroupKey = GroupKey, .Group = group})
                 End If
 
                 ' grp is a deferred query. grp.Count and every grp(m) regroup the source each time
