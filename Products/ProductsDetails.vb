@@ -31,17 +31,17 @@ Public Class ProductsDetails
         Dim AllProducts As New List(Of Proxy.ProductRequestService.Product)
         Try
             Utilities.WriteLog("Get base product details on " & ProductRequestParameters.ListProductCodes.Count & " items")
-            Dim Isbns As List(Of MasterItems)
+            Dim ASINs As List(Of MasterItems)
             Dim UPCs As List(Of MasterItems)
-            Dim EANs As List(Of MasterItems)
+            Dim ISBNs As List(Of MasterItems)
             ' Type is compared with the enum name as text. Items whose Type is not ASIN, ISBN
             ' or UPC are never looked up.
-            Isbns = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.ASIN.ToString).ToList()
+            ASINs = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.ASIN.ToString).ToList()
             ' Each code type gets its own database request and its own Amazon lookup for codes
             ' still missing.
-            If Isbns.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.ASIN, Isbns, ProductRequestParameters))
-            EANs = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.ISBN.ToString).ToList()
-            If EANs.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.ISBN, EANs, ProductRequestParameters))
+            If ASINs.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.ASIN, ASINs, ProductRequestParameters))
+            ISBNs = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.ISBN.ToString).ToList()
+            If ISBNs.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.ISBN, ISBNs, ProductRequestParameters))
             UPCs = ProductRequestParameters.ListProductCodes.Where(Function(x) x.Type = Utilities.ITEM_CODES.UPC.ToString).ToList()
             If UPCs.Count > 0 Then AllProducts.AddRange(GetProductsFromDB(Utilities.ITEM_CODES.UPC, UPCs, ProductRequestParameters))
 
