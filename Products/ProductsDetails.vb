@@ -86,7 +86,7 @@ Public Class ProductsDetails
     ''' <param name="BestProduct">When True, the result whose ASIN matches the item is taken.</param>
     ''' <returns>List of Products</returns>
     Public Function ProcessMissedItemRequest(ByVal MissedItems As List(Of MasterItems), ByVal BestProduct As Boolean) As List(Of Proxy.ProductRequestService.Product)
-        Dim U As String = ""
+        Dim sImageURL As String = ""
         Dim sURL As String = ""
         Dim NewProducts As New List(Of Proxy.ProductRequestService.Product)
         Dim url As String = "https://ecs.amazonaws.com/onca/soap?Service=AWSECommerceService"
@@ -241,9 +241,9 @@ Public Class ProductsDetails
                         Try
 
                             If Amazonitem.LargeImage.URL IsNot Nothing Then
-                                U = Amazonitem.LargeImage.URL
+                                sImageURL = Amazonitem.LargeImage.URL
                             Else
-                                U = ""
+                                sImageURL = ""
                             End If
                             If Amazonitem.DetailPageURL IsNot Nothing Then
                                 sURL = Amazonitem.DetailPageURL
