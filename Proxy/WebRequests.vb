@@ -28,13 +28,13 @@ Public Class WebRequests
     End Function
     Public Function AddNewProducts(ByVal NewProducts As List(Of ProductRequestService.Product)) As String
         ' No credentials are sent with this request.
-        Dim objServiceClient2 As New ServiceClient
+        Dim objServiceClient As New ServiceClient
         Try
-            Dim Result As String = objServiceClient2.AddNewItems(NewProducts)
-            objServiceClient2.Close()
+            Dim Result As String = objServiceClient.AddNewItems(NewProducts)
+            objServiceClient.Close()
             Return Result
         Catch
-            objServiceClient2.Abort()
+            objServiceClient.Abort()
             Throw
         End Try
     End Function
