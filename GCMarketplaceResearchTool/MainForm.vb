@@ -285,84 +285,84 @@ Partial Public Class MainForm
 
         Select Case e.Column.Name
             Case GRID_COLUMN_TECHDETAILLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_TECHNICALDETAILS_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Technical Details Link"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_TECHNICALDETAILS_18x18)
+                e.CellElement.ToolTipText = "Technical Details Link"
             Case GRID_COLUMN_BABYREGISTRYLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_BABY_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Baby Registry Link"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_BABY_18x18)
+                e.CellElement.ToolTipText = "Baby Registry Link"
             Case GRID_COLUMN_WEDDINGREGISTRYLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_WEDDING_REGISTRY_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Wedding Registry Link"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_WEDDING_REGISTRY_18x18)
+                e.CellElement.ToolTipText = "Wedding Registry Link"
             Case GRID_COLUMN_WISHLISTLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_WISHLIST_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Wish list Link"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_WISHLIST_18x18)
+                e.CellElement.ToolTipText = "Wish list Link"
             Case GRID_COLUMN_TELLAFRIENDLINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_TELL_A_FRIEND_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Tell a Friend Link"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_TELL_A_FRIEND_18x18)
+                e.CellElement.ToolTipText = "Tell a Friend Link"
             Case GRID_COLUMN_REVIEWPAGELINK
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_REVIEW_PAGE_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Review Page Link"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_REVIEW_PAGE_18x18)
+                e.CellElement.ToolTipText = "Review Page Link"
             Case GRID_COLUMN_AMAZON_US_HOME_PAGE, GRID_COLUMN_AMAZON_UK_HOME_PAGE, GRID_COLUMN_AMAZON_FR_HOME_PAGE, GRID_COLUMN_AMAZON_DE_HOME_PAGE, GRID_COLUMN_AMAZON_JP_HOME_PAGE, GRID_COLUMN_AMAZON_CA_HOME_PAGE
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_HOME_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Open Details Page"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_HOME_18x18)
+                e.CellElement.ToolTipText = "Open Details Page"
 
             Case GRID_COLUMN_AMAZON_US_LARGE_IMAGE, GRID_COLUMN_AMAZON_UK_LARGE_IMAGE, GRID_COLUMN_AMAZON_FR_LARGE_IMAGE, GRID_COLUMN_AMAZON_DE_LARGE_IMAGE, GRID_COLUMN_AMAZON_JP_LARGE_IMAGE, GRID_COLUMN_AMAZON_CA_LARGE_IMAGE
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_LARGE_IMAGE_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Open Large Image Page"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_LARGE_IMAGE_18x18)
+                e.CellElement.ToolTipText = "Open Large Image Page"
 
             Case GRID_COLUMN_AMAZON_US_REFRESH, GRID_COLUMN_AMAZON_UK_REFRESH, GRID_COLUMN_AMAZON_FR_REFRESH, GRID_COLUMN_AMAZON_DE_REFRESH, GRID_COLUMN_AMAZON_JP_REFRESH, GRID_COLUMN_AMAZON_CA_REFRESH
-                CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).Image = GridImage(Utilities.IMAGE_REFRESH_18x18)
-                CType(e.CellElement, Telerik.WinControls.RadItem).ToolTipText = "Refresh"
+                e.CellElement.Image = GridImage(Utilities.IMAGE_REFRESH_18x18)
+                e.CellElement.ToolTipText = "Refresh"
         End Select
 
         If Not TypeOf e.CellElement Is Telerik.WinControls.UI.GridDataCellElement Then
             Return
         End If
 
-        CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).DrawFill = True
+        e.CellElement.DrawFill = True
 
-        CType(e.CellElement, Telerik.WinControls.UI.LightVisualElement).GradientStyle = GradientStyles.Solid
+        e.CellElement.GradientStyle = GradientStyles.Solid
 
         Select Case True
 
             Case e.CellElement.ColumnInfo.Name.Contains("US")
                 If e.RowIndex Mod 2 = 1 Then
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(US_ALTERNATE_COLOR)
+                    e.CellElement.BackColor = ColorTranslator.FromHtml(US_ALTERNATE_COLOR)
                 Else
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                    e.CellElement.BackColor = Color.Transparent
                 End If
             Case e.CellElement.ColumnInfo.Name.Contains("UK")
                 If e.RowIndex Mod 2 = 1 Then
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(UK_ALTERNATE_COLOR)
+                    e.CellElement.BackColor = ColorTranslator.FromHtml(UK_ALTERNATE_COLOR)
                 Else
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                    e.CellElement.BackColor = Color.Transparent
                 End If
             Case e.CellElement.ColumnInfo.Name.Contains("FR")
                 If e.RowIndex Mod 2 = 1 Then
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(FR_ALTERNATE_COLOR)
+                    e.CellElement.BackColor = ColorTranslator.FromHtml(FR_ALTERNATE_COLOR)
                 Else
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                    e.CellElement.BackColor = Color.Transparent
                 End If
             Case e.CellElement.ColumnInfo.Name.Contains("JP")
                 If e.RowIndex Mod 2 = 1 Then
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(JP_ALTERNATE_COLOR)
+                    e.CellElement.BackColor = ColorTranslator.FromHtml(JP_ALTERNATE_COLOR)
                 Else
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                    e.CellElement.BackColor = Color.Transparent
                 End If
             Case e.CellElement.ColumnInfo.Name.Contains("DE")
                 If e.RowIndex Mod 2 = 1 Then
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(DE_ALTERNATE_COLOR)
+                    e.CellElement.BackColor = ColorTranslator.FromHtml(DE_ALTERNATE_COLOR)
                 Else
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                    e.CellElement.BackColor = Color.Transparent
                 End If
             Case e.CellElement.ColumnInfo.Name.Contains("CA")
                 If e.RowIndex Mod 2 = 1 Then
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = ColorTranslator.FromHtml(CA_ALTERNATE_COLOR)
+                    e.CellElement.BackColor = ColorTranslator.FromHtml(CA_ALTERNATE_COLOR)
                 Else
-                    CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                    e.CellElement.BackColor = Color.Transparent
                 End If
             Case Else
-                CType(e.CellElement, Telerik.WinControls.VisualElement).BackColor = Color.Transparent
+                e.CellElement.BackColor = Color.Transparent
         End Select
 
     End Sub
@@ -389,7 +389,7 @@ Partial Public Class MainForm
     ''' <remarks></remarks>
     Private Sub itemsGrid_CellValueChanging(ByVal sender As System.Object, ByVal e As Telerik.WinControls.UI.ValueChangingEventArgs)
         On Error Resume Next
-        If CType(itemsGrid.CurrentCell, Telerik.WinControls.UI.GridCellElement).ColumnInfo.Name = GRID_COLUMN_SELECT Then
+        If itemsGrid.CurrentCell.ColumnInfo.Name = GRID_COLUMN_SELECT Then
             itemsGrid.CurrentCell.Value = Not itemsGrid.CurrentCell.Value
         End If
 
