@@ -198,14 +198,14 @@ Partial Public Class MainForm
             If (sfd.ShowDialog() = System.Windows.Forms.DialogResult.Cancel) Then
                 Return Nothing
             End If
-            Dim fileName1 As String = sfd.FileName
+            Dim sExportPath As String = sfd.FileName
             ' Grid formatting is carried into the exported file.
             ExcelExporter.ExportVisualSettings = True
             ' The exporter's own extension is set to match the dialog's default.
             ExcelExporter.FileExtension = "xls"
-            ExcelExporter.RunExport(fileName1)
+            ExcelExporter.RunExport(sExportPath)
             sfd = Nothing
-            Return fileName1
+            Return sExportPath
         Catch ex As Exception
             Call Utilities.WriteLog("Error while exporting to excel", True, True, ex)
             Return Nothing
