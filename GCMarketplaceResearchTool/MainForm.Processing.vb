@@ -357,7 +357,6 @@ Partial Public Class MainForm
 
             Dim download As Net.WebClient = New Net.WebClient()
             Dim currentPageContents As String
-            Dim sWeight As String
 
             ' The download blocks the calling thread. DoEvents before and after lets pending
             ' window messages run.
@@ -372,9 +371,7 @@ Partial Public Class MainForm
             ' label is 16 characters, so 5 more are skipped. If the label is at index 100 and
             ' "ounces" at 130, the text from 121 is taken, 9 characters long. Only weights written
             ' in ounces are read.
-            sWeight = currentPageContents.Substring(iStartIndex + 21, iEndIndex - iStartIndex - 21)
-
-            Return sWeight
+            Return currentPageContents.Substring(iStartIndex + 21, iEndIndex - iStartIndex - 21)
 
         Catch ex As Exception
             ' Every failure gives Nothing: download errors, a missing label, or no "ounces" after

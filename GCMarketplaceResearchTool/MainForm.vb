@@ -92,16 +92,12 @@ Partial Public Class MainForm
 
     Private Sub bgPrice_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
 
-        Dim objListPriceDetails As New List(Of MasterItems)
-        objListPriceDetails = GetPriceDetails(DirectCast(e.Argument, List(Of MasterItems)))
-        listPriceDetails.AddRange(objListPriceDetails)
+        listPriceDetails.AddRange(GetPriceDetails(DirectCast(e.Argument, List(Of MasterItems))))
         Application.DoEvents()
     End Sub
 
     Private Sub bgProduct_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
-        Dim objListProducts As New List(Of Proxy.ProductRequestService.Product)
-        objListProducts = GetBaseProductDetails(DirectCast(e.Argument, List(Of MasterItems)))
-        listProductDetails.AddRange(objListProducts)
+        listProductDetails.AddRange(GetBaseProductDetails(DirectCast(e.Argument, List(Of MasterItems))))
         Application.DoEvents()
     End Sub
 
