@@ -198,14 +198,14 @@ Partial Public Class MainForm
             If (sfd.ShowDialog() = System.Windows.Forms.DialogResult.Cancel) Then
                 Return Nothing
             End If
-            Dim fileName1 As String = sfd.FileName
+            Dim sExportPath As String = sfd.FileName
             ' Grid formatting is carried into the exported file.
             ExcelExporter.ExportVisualSettings = True
             ' The exporter's own extension is set to match the dialog's default.
             ExcelExporter.FileExtension = "xls"
-            ExcelExporter.RunExport(fileName1)
+            ExcelExporter.RunExport(sExportPath)
             sfd = Nothing
-            Return fileName1
+            Return sExportPath
         Catch ex As Exception
             Call Utilities.WriteLog("Error while exporting to excel", True, True, ex)
             Return Nothing
@@ -357,7 +357,6 @@ Partial Public Class MainForm
 
             Dim download As Net.WebClient = New Net.WebClient()
             Dim currentPageContents As String
-            Dim sWeight As String
 
             ' The download blocks the calling thread. DoEvents before and after lets pending
             ' window messages run.
@@ -372,9 +371,7 @@ Partial Public Class MainForm
             ' label is 16 characters, so 5 more are skipped. If the label is at index 100 and
             ' "ounces" at 130, the text from 121 is taken, 9 characters long. Only weights written
             ' in ounces are read.
-            sWeight = currentPageContents.Substring(iStartIndex + 21, iEndIndex - iStartIndex - 21)
-
-            Return sWeight
+            Return currentPageContents.Substring(iStartIndex + 21, iEndIndex - iStartIndex - 21)
 
         Catch ex As Exception
             ' Every failure gives Nothing: download errors, a missing label, or no "ounces" after
